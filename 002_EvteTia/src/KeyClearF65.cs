@@ -1,0 +1,76 @@
+using ObriTor.Helpers;
+using System;
+using System.IO;
+using System.Net;
+using System.Security.Authentication.ExtendedProtection;
+using System.Threading.Tasks;
+
+namespace EvteTia
+{
+    class KeyClearF65
+    {
+        /// <summary>
+        /// Runs the vendor clear command for key assignments; no data file is written.
+        /// </summary>
+        internal static async Task<(bool, string)> ClearAsync(IPAddress ip, int timeout)
+        {
+            var (result, errMsg) = (false, "");
+            try
+            {
+                // Check balanza is connected ---------------------------------------------------------------
+                if (!CheckIpConnection.Check(ip.ToString(), out string errorCheckIpConnection))
+                    throw new Exception(errorCheckIpConnection);
+
+                // Check Famadigi.exe ------------------------------------------------------------------------
+                var FamadigiExecutableSource = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Famadigi.fm");
+                if (!System.IO.File.Exists(FamadigiExecutableSource))
+                    throw new Exception($"Error. No se pudo encontrar el siguiente archivo: {FamadigiExecutableSource}");
+
+                var workingDirectory = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "KeyClear", ip.ToString());
+                var famadigiNewPath = System.IO.Path.Combine(workingDirectory, "Famadigi.fm");
+
+                var resultFilePath = System.IO.Path.Combine(workingDirectory, "result");
+
+                System.IO.Directory.CreateDirectory(workingDirectory);
+
+                if (!System.IO.File.Exists(famadigiNewPath))
+                    System.IO.File.Copy(FamadigiExecutableSource, famadigiNewPath);
+
+                // Removing the old result file makes its presence after the run depend on this run
+                // only.
+                System.IO.File.Delete(resultFilePath);
+
+
+                // ||||||||||||||||||  PROCESS SECTION START |||||||||||||||||||||||
+
+                //---------------------------------------- Send Command
+                var cmd = new Cmd();
+
+                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.KeyClearF65Commnad(ip), workingDirectory, timeout, "CMD.EXE");
+
+                // ||||||||||||||||||  PROCESS SECTION END |||||||||||||||||||||||||
+
+
+                if (!mainProcessResult.Item1)
+                    throw new Exception($"Error. El proceso de eliminado de teclas digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.Item2);
+
+
+                // Check result
+                if (!System.IO.File.Exists(resultFilePath))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
+                    throw new Exception($"Error. El proceso de eliminado de teclas no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
+
+
+
+                result = true;
+            }
+            catch (Exception e)
+            {
+                errMsg = e.Message;
+            }
+            // Returns true only when the command finished in time and wrote a result file.
+            return await Task.FromResult((result, errMsg));
+        }
+
+
+    }
+}

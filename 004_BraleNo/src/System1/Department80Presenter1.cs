@@ -1,0 +1,28 @@
+using System;
+using BraleNo;
+
+namespace BraleNo.System1
+{
+    public class Department80Presenter1 : IPresenter<Department80RawDataObject, Department80PeldarexFormatDataObject>
+    {
+        /// <summary>
+        /// Throws when the code is not an integer; a blank or whitespace description becomes
+        /// "DESCONOCIDA".
+        /// </summary>
+        public Department80PeldarexFormatDataObject Convert(Department80RawDataObject rawData)
+        {
+            var department = new Department80PeldarexFormatDataObject();
+            if (!int.TryParse(rawData.Code.ToString(), out var convertIntResult))
+                throw new Exception($"Error, no es posible convertir el código de departamento " +
+                                    $"'{rawData.Code}' en valor numérico.");
+            department.Code = convertIntResult;
+
+            department.Description = rawData.Description;
+            // Trim throws if Description is null, so the raw description must not be null.
+            if (string.IsNullOrEmpty(department.Description.Trim()))
+                department.Description = "DESCONOCIDA";
+
+            return department;
+        }
+    }
+}

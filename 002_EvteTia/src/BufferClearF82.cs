@@ -46,7 +46,7 @@ namespace EvteTia
                 // A failed process result is reported as a timeout in seconds. With timeout 10000
                 // the message says 10 seconds; values under 1000 show 0.
                 if (!mainProcessResult.isSuccess)
-                    throw new Exception($"Error. El proceso de limpieza del buffer digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.error);
+                    throw new Exception($"Error. El proceso de limpieza del buffer digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // The result file is the only sign that the scale answered; success is set only
                 // after it appears.
                 if (!File.Exists(resultFilePath))

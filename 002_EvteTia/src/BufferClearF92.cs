@@ -42,7 +42,7 @@ namespace EvteTia
                 var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.BufferClearF92Command(ip), workingDirectory, timeout);
                 // Integer division sets the seconds in the message; a timeout of 2500 shows 2.
                 if (!mainProcessResult.isSuccess)
-                    throw new Exception($"Error. El proceso de limpieza del buffer digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.error);
+                    throw new Exception($"Error. El proceso de limpieza del buffer digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // A process that finishes but leaves no result file is treated as no response from
                 // the scale.
                 if (!File.Exists(resultFilePath))

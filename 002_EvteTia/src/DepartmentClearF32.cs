@@ -42,7 +42,7 @@ namespace EvteTia
                 // Any failure of the process is reported with the timeout text, and the process
                 // error text is added after it.
                 if (!mainProcessResult1.isSuccess)
-                    throw new Exception($"Error. El proceso de eliminado de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.error);
+                    throw new Exception($"Error. El proceso de eliminado de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.errorMsg);
                 // Without a result file the clear counts as failed, even if the process finished.
                 if (!File.Exists(resultFilePath))
                     throw new Exception("Error. El proceso de eliminado de departamentos no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");

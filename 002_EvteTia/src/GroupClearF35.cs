@@ -40,7 +40,7 @@ namespace EvteTia
                 var mainProcessResult1 = await cmd.SendCommandWithHiddenProcess(DigicomCommands.GroupClearF35Commnad(ip), workingDirectory, timeout);
                 // Any failure of the process is reported with the timeout wording.
                 if (!mainProcessResult1.isSuccess)
-                    throw new Exception($"Error. El proceso de eliminado de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.error);
+                    throw new Exception($"Error. El proceso de eliminado de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.errorMsg);
                 // A missing result file means the scale did not answer, and the call fails.
                 if (!File.Exists(resultFilePath))
                     throw new Exception("Error. El proceso de eliminado de grupos no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");

@@ -41,7 +41,7 @@ namespace EvteTia
                 Cmd cmd = new Cmd();
                 var mainProcessResult1 = await cmd.SendCommandWithHiddenProcess(DigicomCommands.GroupGetF35Command(ip), workingDirectory, timeout);
                 if (!mainProcessResult1.isSuccess)
-                    throw new Exception($"Error. El proceso de lectura de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.error);
+                    throw new Exception($"Error. El proceso de lectura de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.errorMsg);
                 // Both the result file and the data file must exist; a reply without data is an
                 // error.
                 if (!File.Exists(resultFilePath))

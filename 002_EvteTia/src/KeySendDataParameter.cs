@@ -26,7 +26,7 @@ namespace EvteTia
         /// </summary>
         public KeySendDataParameter(int keyNumber, int keyValue, EnumKeyFunctionType functionType)
         {
-            if (keyNumber < 1 && keyNumber > 56)
+            if (keyNumber < 1 || keyNumber > 56)
                 throw new Exception("Error. El numero de la tecla debe estar entre [1-56] (inclusivos).");
 
             // The key number is written in decimal digits padded to 8.

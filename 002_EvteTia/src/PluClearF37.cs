@@ -41,7 +41,7 @@ namespace EvteTia
 
                 var cmd = new Cmd();
                 var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.PluClearF37Commnad(ip), workingDirectory, timeout, "CMD.EXE");
-                if (!mainProcessResult.ExecutionOk) throw new Exception($"Error. El proceso de eliminado de PLUs digicom fue cancelado por tardar más de {timeout} segundos." + mainProcessResult.ErrorMessage);
+                if (!mainProcessResult.isSuccess) throw new Exception($"Error. El proceso de eliminado de PLUs digicom fue cancelado por tardar más de {timeout} segundos." + mainProcessResult.errorMsg);
 
                 #endregion
 

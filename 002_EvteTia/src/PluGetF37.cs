@@ -43,7 +43,7 @@ namespace EvteTia
 
                 var cmd = new Cmd();
                 var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.PluGetF37Command(ip), workingDirectory, timeout, "CMD.EXE");
-                if (!mainProcessResult.ExecutionOk) throw new Exception($"Error. El proceso de lectura de PLUs digicom fue cancelado por tardar más de {timeout} segundos." + mainProcessResult.ErrorMessage);
+                if (!mainProcessResult.isSuccess) throw new Exception($"Error. El proceso de lectura de PLUs digicom fue cancelado por tardar más de {timeout} segundos." + mainProcessResult.errorMsg);
 
                 #endregion
 

@@ -136,7 +136,7 @@ namespace EvteTia
         /// a un objeto del tipo: PluRawData_WeighableWithExpiration.
         /// </summary>
         /// <param name="hexData">Los datos hexadecimales de la balanza</param>
-        public (bool result, string errorMsg) FillProperties(string hexData)
+        public (bool Ok, string ErrorMessage) FillProperties(string hexData)
         {
             //Preparar la data para el resultado de este proceso
             (bool result, string errorMsg) pairResult = (false, "");

@@ -64,8 +64,8 @@ namespace EvteTia
 				Cmd cmd = new Cmd();
 
 				var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.PluSendF37Command(ip), workingDirectory, timeout, "CMD.EXE");
-				if (!mainProcessResult.commandSuccess)
-					throw new Exception($@"Error. El proceso de envio de PLUs digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMessage);
+				if (!mainProcessResult.isSuccess)
+					throw new Exception($@"Error. El proceso de envio de PLUs digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
 				// The tool creates "result" only when the scale answered, so a missing file means
 				// failure even if the process ended in time.

@@ -45,8 +45,8 @@ namespace EvteTia
 
 				var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.SellerClearF68Commnad(ip), workingDirectory, timeout, "CMD.EXE");
 
-				if (!mainProcessResult.commandSuccess)
-					throw new Exception($@"Error. El proceso de eliminado de vendedores digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMessage);
+				if (!mainProcessResult.isSuccess)
+					throw new Exception($@"Error. El proceso de eliminado de vendedores digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
 				// A missing result file means the scale did not respond, even though the process
 				// finished in time.

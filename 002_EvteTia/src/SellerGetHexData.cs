@@ -53,8 +53,8 @@ namespace EvteTia
 
 				var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.SellerGetF68Command(ip), workingDirectory, timeout, "CMD.EXE");
 
-				if (!mainProcessResult.commandSuccess)
-					throw new Exception($@"Error. El proceso de lectura de vendedores digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMessage);
+				if (!mainProcessResult.isSuccess)
+					throw new Exception($@"Error. El proceso de lectura de vendedores digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
 				if (!File.Exists(resultFilePath))
 					throw new Exception("Error. El proceso de lectura de vendedores no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");

@@ -57,8 +57,8 @@ namespace EvteTia
 				Cmd cmd = new Cmd();
 
 				var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.SellerSendF68Command(ip), workingDirectory, timeout, "CMD.EXE");
-				if (!mainProcessResult.commandSuccess)
-					throw new Exception($@"Error. El proceso de envio de vendedores digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMessage);
+				if (!mainProcessResult.isSuccess)
+					throw new Exception($@"Error. El proceso de envio de vendedores digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
 				if (!File.Exists(resultFilePath))
 					throw new Exception("Error en el proceso de envio de vendedores. Revisar conexión e intentar de nuevo.");

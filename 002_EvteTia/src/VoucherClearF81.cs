@@ -42,8 +42,8 @@ namespace EvteTia
 
 				// The timeout message talks about the buffer, although this command clears file
 				// F81.
-				if (!mainProcessResult.commandSuccess)
-					throw new Exception($@"Error. El proceso de limpieza del buffer digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMessage);
+				if (!mainProcessResult.isSuccess)
+					throw new Exception($@"Error. El proceso de limpieza del buffer digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
 				if (!File.Exists(resultFilePath))
 					throw new Exception("No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");

@@ -52,8 +52,8 @@ namespace EvteTia
 
 				var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.VoucherGetF81Command(ip), workingDirectory, timeout, "CMD.EXE");
 
-				if (!mainProcessResult.commandSuccess)
-					throw new Exception($@"Error. El proceso de lectura de vales digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMessage);
+				if (!mainProcessResult.isSuccess)
+					throw new Exception($@"Error. El proceso de lectura de vales digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
 				if (!File.Exists(resultFilePath))
 					throw new Exception("Error. No se pudo lograr lectura de vales. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");

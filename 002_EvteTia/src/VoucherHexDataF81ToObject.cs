@@ -31,7 +31,7 @@ namespace EvteTia
 
             // "E2" alone is the terminator with no blocks, reported as an error text so callers
             // get an empty list.
-            if (string.IsNullOrEmpty(result.Item2) && hexData.Equals("E2")) result.Item2 = "Datos de entrada indican  que la balanza no tiene voucher almacenados. Solo caracter de terminacion 'E2'.";
+            if (string.IsNullOrEmpty(result.Item2) && hexData.Equals("E2")) result.Item2 = "Datos de entrada indican que la balanza no tiene voucher almacenados. Solo caracter de terminacion 'E2'.";
 
             // The data must be whole 728-character blocks plus a 2-character terminator, e.g. 1458
             // = 2 * 728 + 2.

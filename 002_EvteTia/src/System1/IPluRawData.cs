@@ -32,7 +32,7 @@ namespace EvteTia.System1
         string EndPluMark { get; }
 
 
-        (bool DataOk, string Error) FillProperties(string hexData);
+        (bool Ok, string ErrorMessage) FillProperties(string hexData);
     }
 
 

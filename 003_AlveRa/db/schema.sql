@@ -24,6 +24,8 @@ CREATE TABLE invSubFamilias (codfam INT NOT NULL, codsub INT NOT NULL, nomsub VA
 CREATE TABLE invArticulos (codart INT NOT NULL PRIMARY KEY, codalt INT NOT NULL, codbus VARCHAR(20) NOT NULL, nomart VARCHAR(60) NOT NULL,
   codbar VARCHAR(13) NOT NULL, codbarType INT NOT NULL, EAN INT NOT NULL, fecmod DATETIME NOT NULL, codfam INT NOT NULL, codsub INT NOT NULL,
   codGrupo INT NOT NULL, pesable BIT NOT NULL);
+-- Days to expiry of an article's label (no row or 0: no expiry); FrmPlus picks the PLU kind with it.
+CREATE TABLE invArticulosVencimiento (codart INT NOT NULL PRIMARY KEY, diasVencimiento INT NOT NULL);
 CREATE TABLE venListasPrecios (codlis INT NOT NULL PRIMARY KEY, nomlis VARCHAR(60) NOT NULL);
 CREATE TABLE venListasPreciosDetalle (codlis INT NOT NULL, codart INT NOT NULL, valorBruto1 DECIMAL(18,2) NOT NULL, PRIMARY KEY (codlis, codart));
 

@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports System.Net
+Imports System.Threading
 Imports System.Threading.Tasks
 Imports PeldarexUtiles
 Imports EvteTia
@@ -98,7 +99,17 @@ Partial Public Class FrmPlus
 
     Private scalePlu As Plu
 
-    Private scalePluCsv As BraleNo.Plu
+  ''' <summary>
+  ''' Object to get comunication to scales
+  ''' </summary>
+  ''' <remarks>Created to get data in "csv" files</remarks>
+  Private scalePluCsv80 As BraleNo.Plu80
+
+  ''' <summary>
+  ''' Object to get comunication to scales
+  ''' </summary>
+  ''' <remarks>Created to get data in "csv" files</remarks>
+  Private scalePluCsv60 As BraleNo.Plu60
 
     Private modelScale As ObriTor.EnumScalesModel
 
@@ -125,11 +136,191 @@ Partial Public Class FrmPlus
 
     Private blockObject As Boolean
 
-    Private Property IsClosed As Boolean
+  ''' <summary>
+  ''' The property starts as False until code sets it.
+  ''' </summary>
+  Public Property IsClosed As Boolean
 
     Public ProgressBarLoop As Task
 
 #End Region
+
+#End Region
+
+#Region "INICIALIZAR OBJETO"
+
+    Public Sub New(gestorBd As IPeldarexConexion, ip As IPAddress, modelo As ObriTor.EnumScalesModel, userFtp As String, passFtp As String, scalePlu As Plu, scalePluCsv80 As BraleNo.Plu80, scalePluCsv60 As BraleNo.Plu60)
+        InitializeComponent()
+        Me.gestorBd = gestorBd
+        Me.ip = ip
+        Me.modelScale = modelo
+        Me.userFTP = userFtp
+        Me.passFTP = passFtp
+        Me.scalePlu = scalePlu
+        Me.scalePluCsv80 = scalePluCsv80
+        Me.scalePluCsv60 = scalePluCsv60
+
+        ' Sin conexión el formulario se cierra e IsClosed avisa al llamador que no lo muestre.
+        If Not gestorBd.ValidarConexion() Then
+            MessageBox.Show("Error de conexión con base de datos.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Close()
+            IsClosed = True
+            Return
+        End If
+
+        cancellationTokenSource = New Threading.CancellationTokenSource
+        cancellationToken = cancellationTokenSource.Token
+
+        dgvDetalle.AutoGenerateColumns = False
+        cmbArticuloTipoBusqueda.SelectedIndex = 0
+        ' La lista de precios se carga antes de Filtrar, que lee su valor.
+        CargarListasPrecios(gestorBd, cmbListaPrecios)
+        Filtrar()
+        ' Se asocia después de la primera carga, para no filtrar de más mientras se arma la lista.
+        AddHandler cmbListaPrecios.SelectedValueChanged, AddressOf cmbListaPrecios_SelectedValueChanged
+        Me.Text = $"Plus - Balanza({ip.ToString()})"
+    End Sub
+
+#End Region
+
+#Region "METODOS"
+
+    Private Sub ActivateProgressBar(activate As Boolean)
+        showProgressBar = activate
+        ProgressBarX1.Style = ProgressBarStyle.Marquee
+        ProgressBarX1.Visible = activate
+    End Sub
+
+    Private Sub Filtrar()
+        PlusComun.Filtrar(gestorBd, dgvDetalle, lblInfo, CInt(cmbListaPrecios.SelectedValue), txtFiltroGeneral.Text, txtFamiliaCodigo.Text, txtSubFamiliaCodigo.Text,
+                          cmbArticuloTipoBusqueda.SelectedIndex, txtArticuloCodigo.Text)
+    End Sub
+
+    Private Sub btnFiltrar_Click(sender As Object, e As EventArgs) Handles btnFiltrar.Click, btnFiltrosExactos.Click
+        Filtrar()
+    End Sub
+
+    Private Sub txtFiltroGeneral_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtFiltroGeneral.KeyPress
+        ' Enter filtra; se marca como manejada para que no llegue al cuadro de texto.
+        If e.KeyChar = Chr(13) Then
+            Filtrar()
+            e.Handled = True
+        End If
+    End Sub
+
+    Private Sub cmbListaPrecios_SelectedValueChanged(sender As Object, e As EventArgs)
+        Filtrar()
+    End Sub
+
+    Private Sub cmbArticuloTipoBusqueda_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbArticuloTipoBusqueda.SelectedIndexChanged
+        ' El valor escrito correspondía al tipo anterior.
+        txtArticuloCodigo.Text = ""
+    End Sub
+
+    Private Sub txtFamiliaCodigo_ButtonCustomClick(sender As Object, e As EventArgs) Handles txtFamiliaCodigo.ButtonCustomClick
+        AyudaFamilia(txtFamiliaCodigo, TxtFamiliaDescripcion, txtSubFamiliaCodigo, txtSubFamiliaDescripcion)
+    End Sub
+
+    Private Sub txtSubFamiliaCodigo_ButtonCustomClick(sender As Object, e As EventArgs) Handles txtSubFamiliaCodigo.ButtonCustomClick
+        AyudaSubFamilia(txtFamiliaCodigo, TxtFamiliaDescripcion, txtSubFamiliaCodigo, txtSubFamiliaDescripcion)
+    End Sub
+
+    Private Sub txtArticuloCodigo_ButtonCustomClick(sender As Object, e As EventArgs) Handles txtArticuloCodigo.ButtonCustomClick
+        AyudaArticulo(txtArticuloCodigo, cmbArticuloTipoBusqueda.SelectedIndex)
+    End Sub
+
+    Private Sub txtFamiliaCodigo_ButtonCustom2Click(sender As Object, e As EventArgs) Handles txtFamiliaCodigo.ButtonCustom2Click
+        txtFamiliaCodigo.Text = "" : TxtFamiliaDescripcion.Text = ""
+    End Sub
+
+    Private Sub txtSubFamiliaCodigo_ButtonCustom2Click(sender As Object, e As EventArgs) Handles txtSubFamiliaCodigo.ButtonCustom2Click
+        txtSubFamiliaCodigo.Text = "" : txtSubFamiliaDescripcion.Text = ""
+    End Sub
+
+    Private Sub txtArticuloCodigo_ButtonCustom2Click(sender As Object, e As EventArgs) Handles txtArticuloCodigo.ButtonCustom2Click
+        txtArticuloCodigo.Text = ""
+    End Sub
+
+    Private Sub dgvDetalle_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDetalle.CellDoubleClick
+        ' Un doble clic en el encabezado (fila -1) lanza y no cambia nada.
+        Try
+            dgvDetalle.Item(dgvDetalleSeleccion.Index, e.RowIndex).Value = Not dgvDetalle.Item(dgvDetalleSeleccion.Index, e.RowIndex).Value
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub ToolStripMenuItemMarcarTodo_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemMarcarTodo.Click
+        Marcar(dgvDetalle, dgvDetalleSeleccion, True)
+    End Sub
+
+    Private Sub ToolStripMenuItemDesmarcarTodo_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemDesmarcarTodo.Click
+        Marcar(dgvDetalle, dgvDetalleSeleccion, False)
+    End Sub
+
+    ''' <summary>
+    ''' Envía los PLUs marcados; los que no se pueden codificar se informan en Item2 y no se envían.
+    ''' </summary>
+    Public Async Function CargarPlusAsync() As Task(Of (Boolean, String))
+        Return Await EnviarPlusAsync(ip, modelScale, userFTP, passFTP, FilasMarcadas(dgvDetalle, dgvDetalleSeleccion), scalePlu, scalePluCsv80, scalePluCsv60)
+    End Function
+
+    Public Async Function LeerPlusAsync() As Task(Of (String, String))
+        Return Await PlusComun.LeerPlusAsync(ip, modelScale, userFTP, passFTP, scalePlu, scalePluCsv80, scalePluCsv60)
+    End Function
+
+    Public Async Function LimpiarPlusAsync() As Task(Of (Boolean, String))
+        Return Await PlusComun.LimpiarPlusAsync(ip, modelScale, userFTP, passFTP, scalePlu, scalePluCsv80, scalePluCsv60)
+    End Function
+
+    Private Async Sub btnBalanzaCargar_Click(sender As Object, e As EventArgs) Handles btnBalanzaCargar.Click
+        ' La barra visible marca una operación en curso.
+        If ProgressBarX1.Visible = True Then Exit Sub
+        ActivateProgressBar(True)
+        Dim resultado = Await CargarPlusAsync()
+        If resultado.Item1 AndAlso resultado.Item2 = "" Then
+            MessageBox.Show("Envio exitoso", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        ElseIf resultado.Item1 Then
+            MessageBox.Show("Envio exitoso. " & resultado.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        Else
+            MessageBox.Show(resultado.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+        ActivateProgressBar(False)
+    End Sub
+
+    Private Async Sub btnBalanzaLeer_Click(sender As Object, e As EventArgs) Handles btnBalanzaLeer.Click
+        If ProgressBarX1.Visible = True Then Exit Sub
+        ActivateProgressBar(True)
+        Dim result = Await LeerPlusAsync()
+        If String.IsNullOrEmpty(result.Item2) Then
+            Dim frmVisorTxxt As New FrmVisorTexto("PLUS", $"BALANZA '{ip.ToString}'", result.Item1)
+            frmVisorTxxt.Show()
+        Else
+            MessageBox.Show(result.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+        ActivateProgressBar(False)
+    End Sub
+
+    Private Async Sub btnBalanzaLimpiar_Click(sender As Object, e As EventArgs) Handles btnBalanzaLimpiar.Click
+        If ProgressBarX1.Visible = True Then Exit Sub
+        ActivateProgressBar(True)
+        Dim resultado = Await LimpiarPlusAsync()
+        If resultado.Item1 Then
+            MessageBox.Show("Eliminado exitoso", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Else
+            MessageBox.Show(resultado.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+        ActivateProgressBar(False)
+    End Sub
+
+    ''' <summary>
+    ''' Al volver del Await el cierre ya siguió su curso; la demora no retiene el formulario.
+    ''' </summary>
+    Private Async Sub FrmPlus_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        CType(gestorBd, IDisposable).Dispose()
+        Me.cancellationTokenSource?.Cancel()
+        Me.IsClosed = True
+        Await Task.Delay(3000)
+    End Sub
 
 #End Region
 

@@ -78,4 +78,12 @@ Partial Public Class FrmPlusMasivos
 
 #End Region
 
+    Public Sub New(gestorBd As IPeldarexConexion, balanzas As List(Of ScaleControl), scalePlu As Plu, scalePluCsv As BraleNo.Plu80, scalePluCsv60 As BraleNo.Plu60)
+        Me.gestorBd = gestorBd
+        Me.balanzas = balanzas
+        Me.scalePlu = scalePlu
+        Me.scalePluCsv = scalePluCsv
+        Me.scalePluCsv60 = scalePluCsv60
+    End Sub
+
 End Class

@@ -6,8 +6,8 @@ Imports ObriTor.Helpers
 
 ''' <summary>
 ''' Seller list for one scale. It loads sellers from the database, filtered by branch and text, and
-''' sends, reads or clears them on the scale at ip. DIGI_SM_120 uses CSV over FTP; other models are
-''' reached directly.
+''' sends, reads or clears them on the scale at ip. DIGI_SM_120 (Seller80) and DIGI_SM_60 (Seller60) use
+''' CSV over FTP; other models are reached directly.
 ''' </summary>
 Public Class FrmVendedores
     Private ReadOnly gestorBd As IPeldarexConexion
@@ -16,7 +16,7 @@ Public Class FrmVendedores
     Private userFTP As String
     Private passFTP As String
     Private scaleSeller As Seller
-    Private scaleSellerCsv As BraleNo.Seller
+    Private scaleSellerCsv As Object
     Private cancellationTokenSource As New CancellationTokenSource
     Private cancellationToken As CancellationToken
     Dim showProgressBar As Boolean = False
@@ -59,14 +59,14 @@ Public Class FrmVendedores
                                                End Try
                                            End While
                                        End Sub, cancellationToken)
-    Public Sub New(gestorBd As IPeldarexConexion, ip As System.Net.IPAddress, modelo As EnumScalesModel, userFtp As String, passFtp As String, scaleSeller As Seller, scaleSellerCsv As BraleNo.Seller)
+    Public Sub New(gestorBd As IPeldarexConexion, ip As System.Net.IPAddress, modelo As EnumScalesModel, userFtp As String, passFtp As String, scaleSeller As Seller, scaleSellerCsv As BraleNo.Seller80, scaleSellerCsv60 As BraleNo.Seller60)
 
         InitializeComponent()
 
         Me.gestorBd = gestorBd
         Me.ip = ip
         Me.scaleSeller = scaleSeller
-        Me.scaleSellerCsv = scaleSellerCsv
+        Me.scaleSellerCsv = If(modelo = EnumScalesModel.DIGI_SM_60, CObj(scaleSellerCsv60), scaleSellerCsv)
         modelScale = modelo
         userFTP = userFtp
         passFTP = passFtp
@@ -87,9 +87,9 @@ Public Class FrmVendedores
         ' The branches must be bound before Filtrar, whose query reads cmbSucursal.SelectedValue.
         CargarCmbSucursal(gestorBd)
         Filtrar(gestorBd)
-        ' The password box is shown only for DIGI_SM_120, the model whose sends carry a password.
+        ' The password box is shown only for the CSV models, whose sends carry a password.
         ' It starts empty either way.
-        If modelScale = EnumScalesModel.DIGI_SM_120 Then
+        If modelScale = EnumScalesModel.DIGI_SM_120 Or modelScale = EnumScalesModel.DIGI_SM_60 Then
             LblPasswordVend.Visible = True
             TxbPasswordVend.Visible = True
             TxbPasswordVend.Text = ""
@@ -265,10 +265,10 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         If ProgressBarX1.Visible = True Then Exit Sub
         ActivateProgressBar(True)
 
-        ' DIGI_SM_120 is reached through CSV files over FTP with the stored credentials; other
+        ' DIGI_SM_120 and DIGI_SM_60 are reached through CSV files over FTP with the stored credentials; other
         ' models go directly through scaleSeller. An empty Item2 means success, and Item1 then
         ' holds the report text.
-        If modelScale = EnumScalesModel.DIGI_SM_120 Then
+        If modelScale = EnumScalesModel.DIGI_SM_120 Or modelScale = EnumScalesModel.DIGI_SM_60 Then
             Dim result = Await Me.LeerVendedoresBalanzaCsvAsync(ip, userFTP, passFTP, scaleSellerCsv)
             If String.IsNullOrEmpty(result.Item2) Then
                 Dim frmVisorTxxt As New FrmVisorTexto("VENDEDORES", $"BALANZA '{ip.ToString}'", result.Item1)
@@ -293,7 +293,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         If ProgressBarX1.Visible = True Then Exit Sub
         ActivateProgressBar(True)
 
-        If modelScale = EnumScalesModel.DIGI_SM_120 Then
+        If modelScale = EnumScalesModel.DIGI_SM_120 Or modelScale = EnumScalesModel.DIGI_SM_60 Then
             Dim err = Await Me.LimpiarDatosCsvBalanzaAsync(ip, userFTP, passFTP, scaleSellerCsv)
             If err.Item1 Then
                 MessageBox.Show("Eliminado exitoso", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -314,8 +314,8 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
     Private Async Sub btnCargar_Click(sender As Object, e As EventArgs) Handles btnCargar.Click
         If ProgressBarX1.Visible = True Then Exit Sub
         ActivateProgressBar(True)
-        If modelScale = EnumScalesModel.DIGI_SM_120 Then
-            ' Only this model needs a password. The bar is switched off before returning, or the
+        If modelScale = EnumScalesModel.DIGI_SM_120 Or modelScale = EnumScalesModel.DIGI_SM_60 Then
+            ' Only the CSV models need a password. The bar is switched off before returning, or the
             ' busy check would block every later click.
             If TxbPasswordVend.Text = "" Then
                 MessageBox.Show("Debe ingresar una Contraseña", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -380,7 +380,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         Return resultado
     End Function
 
-    Private Async Function EnviarDatosVendedoresCsvAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleCsvSeller As BraleNo.Seller) As Task(Of (Boolean, String))
+    Private Async Function EnviarDatosVendedoresCsvAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleCsvSeller As Object) As Task(Of (Boolean, String))
 
         Dim Vendedores As New List(Of BraleNo.SellerRawDataObject)
         Dim errores As String = ""
@@ -457,9 +457,9 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
     ''' converts the records. The file is deleted only after a successful parse; on a parse error it
     ''' stays on disk.
     ''' </summary>
-    Public Shared Async Function LeerVendedoresBalanzaCsvSellerPeldarexFormatDataObjectAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleSellerCsv As BraleNo.Seller) As Task(Of (List(Of BraleNo.SellerCsvPeldarexFormatDataObject), String))
+    Public Shared Async Function LeerVendedoresBalanzaCsvSellerPeldarexFormatDataObjectAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleSellerCsv As Object) As Task(Of (List(Of Object), String))
         '-----------Sellers------------------
-        Dim vendedores As (List(Of BraleNo.SellerCsvPeldarexFormatDataObject), String) = (New List(Of BraleNo.SellerCsvPeldarexFormatDataObject), "")
+        Dim vendedores As (List(Of Object), String) = (New List(Of Object), "")
 
         'OBTENGO LOS DATOS CRUDOS DE LA BALANZA
         Dim pathRestult = Await scaleSellerCsv.GetCsvAsync(ip, userFtp, passFtp, 15000)
@@ -483,7 +483,8 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         IO.File.Delete(pathRestult.Item1.PathData)
         'SI NO HAY ERROR CORVIERTO LOS DATOS DEL ARCHIVO CSV RAW PARA SER USADO POR BALANZA
 
-        vendedores = Await scaleSellerCsv.ConvertAsync(resultConvertCsvToObject.Item1)
+        Dim presentados = Await scaleSellerCsv.ConvertAsync(resultConvertCsvToObject.Item1)
+        vendedores = (CType(presentados.Item1, IEnumerable(Of Object)).ToList, presentados.Item2)
 
         Return vendedores
     End Function
@@ -504,7 +505,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         Return result
     End Function
 
-    Public Shared Async Function LeerVendedoresBalanzaCsvAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleSeller As BraleNo.Seller) As Task(Of (String, String))
+    Public Shared Async Function LeerVendedoresBalanzaCsvAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleSeller As Object) As Task(Of (String, String))
         Dim result As (String, String) = ("", "")
         Dim resl = Await LeerVendedoresBalanzaCsvSellerPeldarexFormatDataObjectAsync(ip, userFtp, passFtp, scaleSeller)
         If Not String.IsNullOrEmpty(resl.Item2) Then
@@ -520,7 +521,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
                      Codigo   Nombre
                 "
             For Each itm In resl.Item1
-                result.Item1 &= $"{vbNewLine}     {itm.SellerCode.ToString("0#").PadLeft(6, " "c)}   {itm.SellerName}"
+                result.Item1 &= $"{vbNewLine}     {CInt(itm.SellerCode).ToString("0#").PadLeft(6, " "c)}   {itm.SellerName}"
             Next
         End If
 
@@ -556,14 +557,14 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         End Try
         Return resulOperation
     End Function
-    Public Shared Async Function LeerDatosBalanzaCsvDataTableAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleSellerCsv As BraleNo.Seller) As Task(Of (DataTable, String))
+    Public Shared Async Function LeerDatosBalanzaCsvDataTableAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleSellerCsv As Object) As Task(Of (DataTable, String))
 
         Dim dt = New DataTable("SELLERS")
         dt.Columns.Add("clave")
         dt.Columns.Add("descripcion")
 
         Dim resulOperation As (DataTable, String) = (dt, "")
-        Dim result As (List(Of BraleNo.SellerCsvPeldarexFormatDataObject), String) = (New List(Of BraleNo.SellerCsvPeldarexFormatDataObject), "")
+        Dim result As (List(Of Object), String) = (New List(Of Object), "")
         Try
 
 
@@ -596,7 +597,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
     ''' ClearBufferCsvAsync is given the records read from the scale's current file, so a failed
     ''' download or parse clears nothing.
     ''' </summary>
-    Public Shared Async Function LimpiarDatosCsvBalanzaAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleSellerCsv As BraleNo.Seller) As Task(Of Object)
+    Public Shared Async Function LimpiarDatosCsvBalanzaAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleSellerCsv As Object) As Task(Of Object)
         Dim Resultado As (Boolean, String) = (False, "")
 
         'OBTENGO LOS DATOS CRUDOS DE LA BALANZA

@@ -1,15 +1,6 @@
 Partial Public Class FrmPlus
     Inherits System.Windows.Forms.Form
 
-#Region "INICIALIZAR OBJETO"
-
-
-
-
-
-
-#End Region
-
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()

@@ -29,8 +29,8 @@ Public Class FrmDepartamentos
         Me.scaleDepartmentCsv80 = scaleDepartmentCsv80
         Me.scaleDepartmentCsv60 = scaleDepartmentCsv60
         modelScale = modelo
-        userFTP = userFtp
-        passFTP = passFtp
+        Me.userFTP = userFtp
+        Me.passFTP = passFtp
         barra = New BarraProgreso(ProgressBarX1)
 
         If Not gestorBd.ValidarConexion() Then

@@ -27,8 +27,8 @@ Public Class FrmGrupos
         Me.scaleGroup = scaleGroup
         Me.scaleGroupCsv = If(modelo = EnumScalesModel.DIGI_SM_60, CObj(scaleGroupCsv60), scaleGroupCsv80)
         modelScale = modelo
-        userFTP = userFtp
-        passFTP = passFtp
+        Me.userFTP = userFtp
+        Me.passFTP = passFtp
         barra = New BarraProgreso(ProgressBarX1)
 
         If Not gestorBd.ValidarConexion() Then

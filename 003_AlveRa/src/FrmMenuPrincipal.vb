@@ -746,7 +746,7 @@ Public Class FrmMenuPrincipal
                                 dataIn = dataIn.Replace("*", "")
                                 dataIn = dataIn.Replace("?", "")
                                 dataIn = dataIn.Replace("""", "")
-                                dataIn = dataIn.Replace("*", "")
+                                dataIn = dataIn.Replace("/", "")
                                 dataIn = dataIn.Replace("<", "")
                                 dataIn = dataIn.Replace(">", "")
                                 dataIn = dataIn.Replace("|", "")
@@ -794,7 +794,7 @@ Public Class FrmMenuPrincipal
         Dim error1 As String = ""
         Try
             Dim op As New OpenFileDialog()
-            op.Filter = "Peldarex Scale (*.peldarex)|"
+            op.Filter = "Peldarex Scale (*.peldarex)|*.peldarex"
             op.Title = "Seleccione archivo .peldarex"
             Dim resultPreDialog As Integer = op.ShowDialog()
             If op.CheckPathExists = False Or resultPreDialog = Windows.Forms.DialogResult.Cancel Then

@@ -27,8 +27,8 @@ Public Class FrmTeclas
         Me.scaleKey = scaleKey
         Me.scaleKeyCsv = If(modelo = EnumScalesModel.DIGI_SM_60, CObj(scaleKeyCsv60), scaleKeyCsv80)
         modelScale = modelo
-        userFTP = userFtp
-        passFTP = passFtp
+        Me.userFTP = userFtp
+        Me.passFTP = passFtp
         barra = New BarraProgreso(ProgressBarX1)
 
         If Not gestorBd.ValidarConexion() Then

@@ -68,8 +68,8 @@ Public Class FrmVendedores
         Me.scaleSeller = scaleSeller
         Me.scaleSellerCsv = If(modelo = EnumScalesModel.DIGI_SM_60, CObj(scaleSellerCsv60), scaleSellerCsv)
         modelScale = modelo
-        userFTP = userFtp
-        passFTP = passFtp
+        Me.userFTP = userFtp
+        Me.passFTP = passFtp
 
         ' On a failed connection the form closes and IsClosed tells the caller not to use it. The
         ' token, lists and handlers are never set up.

@@ -92,7 +92,7 @@ Public Class ValesPeldarexConvertidorEnDataTable
                     Now, 'fecha termino
                     Now, 'fecha validez
                     voucher.Header.Fecha,  'fecha vale
-                    voucher.Details.Sum(Function(x) x.Cantidad), 'cantidad
+                    voucher.Details.Where(Function(x) Not x.Eliminado).Sum(Function(x) x.Cantidad), 'cantidad
                     total, 'total
                     voucher.Header.CodigoVendedor,
                     codloc, 'codloc

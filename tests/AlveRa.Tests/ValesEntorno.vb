@@ -118,7 +118,7 @@ Public Class ValesEntorno
                         End SyncLock
                     End Function)
         Catch ex As TimeoutException
-            Throw New TimeoutException($"{menu.Text} {menu.Balanzas.Count} {menu.Estado} {menu.rtbNotificaciones.Text} Registro: " & String.Join(vbLf, registro))
+            Throw New TimeoutException($"Estado {menu.Estado}. Registro: " & String.Join(vbLf, registro))
         End Try
         Return (menu, registro)
     End Function
@@ -155,6 +155,10 @@ Public Class ValesEntorno
         End If
         Esperar(Function() menu.Estado = FrmMenuPrincipal.enumEstadoLectorVales.Desactivado)
         If Not cerrando Then menu.Close() : Desuscribir()
+        ' Closing saved the settings: later tests must not find the reader starting by itself.
+        AlveRa.My.MySettings.Default.InicioAutomatico = False
+        AlveRa.My.MySettings.Default.BalanzasSerializadas = ""
+        AlveRa.My.MySettings.Default.Save()
     End Sub
 
     Public Shared Sub Esperar(condicion As Func(Of Boolean), Optional segundos As Integer = 90)

@@ -136,7 +136,6 @@ Partial Class FrmTeclas
         '
         'dgvDetalleTipo
         '
-        Me.dgvDetalleTipo.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.AllCells
         Me.dgvDetalleTipo.DataPropertyName = "tipo"
         Me.dgvDetalleTipo.HeaderText = "Tipo"
         Me.dgvDetalleTipo.MinimumWidth = 6

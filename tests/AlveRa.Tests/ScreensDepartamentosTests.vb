@@ -4,11 +4,11 @@ Imports AlveRa
 Imports ObriTor
 Imports E = AlveRa.Tests.ScreensEntorno
 
+<Collection("Screens")>
 Public Class ScreensDepartamentosTests
-    Implements IClassFixture(Of ScreensEntorno)
 
     Private Shared Function Abrir(ip As IPAddress, Optional modelo As EnumScalesModel? = Nothing) As FrmDepartamentos
-        Return New FrmDepartamentos(E.Conexion, ip, New EvteTia.Department, New BraleNo.Department80, New BraleNo.Department60, If(modelo, E.Modelo(ip)), "user", "pass")
+        Return E.Abrir(Function() New FrmDepartamentos(E.Conexion, ip, New EvteTia.Department, New BraleNo.Department80, New BraleNo.Department60, If(modelo, E.Modelo(ip)), "user", "pass"))
     End Function
 
     ' The database's departments 1 and 3 (of 1-3) go to each kind of scale and come back in the report.

@@ -2,6 +2,11 @@ Imports System.IO
 Imports System.Net
 Imports PeldarexUtiles
 
+<Xunit.CollectionDefinition("Screens")>
+Public Class ScreensColeccion
+    Implements Xunit.ICollectionFixture(Of ScreensEntorno)
+End Class
+
 ''' <summary>
 ''' Stand-ins for the scale-screen tests: stubs/ on PATH, a scale memory of their own (SCALES_DIR),
 ''' FTP scales at 127.0.0.41 (model 3) and 127.0.0.42 (model 4), a Famadigi scale at 127.0.0.40, and
@@ -66,16 +71,41 @@ Public Class ScreensEntorno
     End Sub
 
     ''' <summary>
-    ''' Waits for a screen's operation as the program runs it: its continuations come back on this
-    ''' thread's message loop (the form installed the WinForms context), so the loop is pumped.
+    ''' What the screens' Awaits come back to: this thread, when Esperar runs them. (Mono's WinForms
+    ''' context posts to the thread that first made one, which may be another test's thread.)
     ''' </summary>
-    Public Shared Function Esperar(Of T)(tarea As Task(Of T)) As T
+    Private Class ContextoDelHilo
+        Inherits Threading.SynchronizationContext
+        Public ReadOnly Pendientes As New Concurrent.ConcurrentQueue(Of Action)
+        Public Overrides Sub Post(d As Threading.SendOrPostCallback, state As Object)
+            Pendientes.Enqueue(Sub() d(state))
+        End Sub
+    End Class
+
+    Private Shared ReadOnly contexto As New ContextoDelHilo
+
+    Public Shared Function Abrir(Of T)(crear As Func(Of T)) As T
+        Dim form = crear()
+        Threading.SynchronizationContext.SetSynchronizationContext(contexto)
+        Return form
+    End Function
+
+    ''' <summary>
+    ''' Pumps this thread's messages and the Awaits that came back to it until the condition holds.
+    ''' </summary>
+    Public Shared Function EsperarQue(condicion As Func(Of Boolean), Optional segundos As Integer = 60) As Boolean
         Dim reloj = Stopwatch.StartNew
-        Do Until tarea.IsCompleted
-            If reloj.Elapsed.TotalSeconds > 60 Then Throw New TimeoutException
+        Do Until condicion() OrElse reloj.Elapsed.TotalSeconds > segundos
             Application.DoEvents()
-            Threading.Thread.Sleep(10)
+            Dim pendiente As Action = Nothing
+            If contexto.Pendientes.TryDequeue(pendiente) Then pendiente() Else Threading.Thread.Sleep(10)
         Loop
+        Return condicion()
+    End Function
+
+    ''' <summary>A screen's operation, waited for as the program's message loop would.</summary>
+    Public Shared Function Esperar(Of T)(tarea As Task(Of T)) As T
+        If Not EsperarQue(Function() tarea.IsCompleted) Then Throw New TimeoutException
         Return tarea.Result
     End Function
 

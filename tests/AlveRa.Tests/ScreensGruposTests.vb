@@ -4,11 +4,11 @@ Imports AlveRa
 Imports ObriTor
 Imports E = AlveRa.Tests.ScreensEntorno
 
+<Collection("Screens")>
 Public Class ScreensGruposTests
-    Implements IClassFixture(Of ScreensEntorno)
 
     Private Shared Function Abrir(ip As IPAddress, Optional modelo As EnumScalesModel? = Nothing) As FrmGrupos
-        Return New FrmGrupos(E.Conexion, ip, If(modelo, E.Modelo(ip)), "user", "pass", New EvteTia.Group, New BraleNo.Group80, New BraleNo.Group60)
+        Return E.Abrir(Function() New FrmGrupos(E.Conexion, ip, If(modelo, E.Modelo(ip)), "user", "pass", New EvteTia.Group, New BraleNo.Group80, New BraleNo.Group60))
     End Function
 
     ' The database's groups 2 and 4 (of 1-4) go with their department to each kind of scale and come back.

@@ -4,11 +4,11 @@ Imports AlveRa
 Imports ObriTor
 Imports E = AlveRa.Tests.ScreensEntorno
 
+<Collection("Screens")>
 Public Class ScreensTeclasTests
-    Implements IClassFixture(Of ScreensEntorno)
 
     Private Shared Function Abrir(ip As IPAddress, Optional modelo As EnumScalesModel? = Nothing) As FrmTeclas
-        Return New FrmTeclas(E.Conexion, ip, If(modelo, E.Modelo(ip)), "user", "pass", New EvteTia.Key, New BraleNo.Key80, New BraleNo.Key60)
+        Return E.Abrir(Function() New FrmTeclas(E.Conexion, ip, If(modelo, E.Modelo(ip)), "user", "pass", New EvteTia.Key, New BraleNo.Key80, New BraleNo.Key60))
     End Function
 
     ' Keys 1 (PLU 101) and 3 (seller 1) of the database go to each kind of scale and come back.

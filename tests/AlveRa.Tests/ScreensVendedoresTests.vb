@@ -7,11 +7,11 @@ Imports E = AlveRa.Tests.ScreensEntorno
 
 ' FrmVendedores (first commit) keeps its send functions private: they are called as its buttons call
 ' them, with the scale objects and FTP user the constructor stored.
+<Collection("Screens")>
 Public Class ScreensVendedoresTests
-    Implements IClassFixture(Of ScreensEntorno)
 
     Private Shared Function Abrir(ip As IPAddress, Optional modelo As EnumScalesModel? = Nothing) As FrmVendedores
-        Dim form = New FrmVendedores(E.Conexion, ip, If(modelo, E.Modelo(ip)), "user", "pass", New EvteTia.Seller, New BraleNo.Seller80, New BraleNo.Seller60)
+        Dim form = E.Abrir(Function() New FrmVendedores(E.Conexion, ip, If(modelo, E.Modelo(ip)), "user", "pass", New EvteTia.Seller, New BraleNo.Seller80, New BraleNo.Seller60))
         form.TxbPasswordVend.Text = "1234"
         Return form
     End Function

@@ -7,10 +7,8 @@ Imports ObriTor
 ''' <summary>
 ''' Los trabajos de la ventana principal, como los hace el usuario: los diálogos los contesta Responder.
 ''' </summary>
-<Collection("MenuSql")>
+<Collection("Entorno")>
 Public Class MenuTrabajosTests
-
-    Private ReadOnly cadena As String = MenuSqlServidor.Cadena
 
     Private Shared Function Ips(balanzas As IEnumerable(Of ScaleControl)) As String
         Return String.Join(" ", balanzas.Select(Function(b) $"{b.Ip}/{b.IdBalanza}/{b.SucursalCodigo}"))
@@ -19,7 +17,7 @@ Public Class MenuTrabajosTests
     ' Trabajo 1: el diálogo (con la ayuda F4 de sucursal), el ping y el guardado; una IP repetida pregunta y "Sí" aborta.
     <Fact>
     Public Sub Menu_AgregarBalanza()
-        Using menu = NuevoMenu(cadena)
+        Using menu = NuevoMenu(Cadena)
             Dim llenar = Function(ip As String) As Action(Of Form)
                              Return Sub(f)
                                         Dim d = CType(f, FrmAgregarBalanza)
@@ -45,7 +43,7 @@ Public Class MenuTrabajosTests
     ' Trabajo 2: doble clic en IP, ID y sucursal de la tarjeta; un ID fuera de 1-99 no cambia nada; deshabilitar y eliminar.
     <Fact>
     Public Sub Menu_EditarBalanza()
-        Using menu = NuevoMenu(cadena, Balanza("127.0.0.61", "1", 2), Balanza("127.0.0.62", "2", 2))
+        Using menu = NuevoMenu(Cadena, Balanza("127.0.0.61", "1", 2), Balanza("127.0.0.62", "2", 2))
             Dim b = menu.Balanzas(0)
             Responder(Escribir("127.0.0.63", "OK")) : Disparar(b.lblIp, "OnDoubleClick")
             Responder(Escribir("15", "OK")) : Disparar(b.lblId, "OnDoubleClick")
@@ -58,7 +56,7 @@ Public Class MenuTrabajosTests
 
             Responder(Pulsar("Yes")) : b.btnEliminar.PerformClick()
             Assert.Equal("127.0.0.62/2/2", Ips(menu.Balanzas))
-            Assert.True(Esperar(Function() menu.flowPanelBalanzas.Controls.Count = 1, 5))
+            Assert.True(EsperarQue(Function() menu.flowPanelBalanzas.Controls.Count = 1, 5))
             menu.Close()
         End Using
     End Sub
@@ -66,16 +64,16 @@ Public Class MenuTrabajosTests
     ' Trabajo 3: el filtro por sucursal, los conteos, el estado de la conexión y las notificaciones.
     <Fact>
     Public Sub Menu_FiltroConteosConexionNotificaciones()
-        Using menu = NuevoMenu(cadena, Balanza("127.0.0.64", "1", 1), Balanza("127.0.0.65", "2", 2, "NORTE"), Balanza("127.0.0.66", "3", 2, "NORTE"))
+        Using menu = NuevoMenu(Cadena, Balanza("127.0.0.64", "1", 1), Balanza("127.0.0.65", "2", 2, "NORTE"), Balanza("127.0.0.66", "3", 2, "NORTE"))
             Assert.Equal(3, menu.cmbBalanzasFiltroSucursales.Items.Count)
             menu.cmbBalanzasFiltroSucursales.SelectedValue = 2
             Assert.Equal("127.0.0.65/2/2 127.0.0.66/3/2", Ips(menu.flowPanelBalanzas.Controls.Cast(Of ScaleControl)))
-            Assert.True(Esperar(Function() menu.lblCantBalanzas.Text.EndsWith("2/3") AndAlso menu.lblConexion.Text = "Conexión: Ok", 15), menu.lblCantBalanzas.Text & menu.lblConexion.Text)
+            Assert.True(EsperarQue(Function() menu.lblCantBalanzas.Text.EndsWith("2/3") AndAlso menu.lblConexion.Text = "Conexión: Ok", 15), menu.lblCantBalanzas.Text & menu.lblConexion.Text)
             Assert.Contains("- Se agregó exitosamente la balanza '127.0.0.66'.", menu.rtbNotificaciones.Text)
             menu.Close()
         End Using
-        Using menu = NuevoMenu(Utiles.CrearCadenaConexion("127.0.0.1,1", "ERP", "sa", "alvera"))
-            Assert.True(Esperar(Function() menu.lblConexion.Text = "Conexión: Error", 15), menu.lblConexion.Text)
+        Using menu = NuevoMenu(SinServidor)
+            Assert.True(EsperarQue(Function() menu.lblConexion.Text = "Conexión: Error", 15), menu.lblConexion.Text)
             menu.Close()
         End Using
     End Sub
@@ -111,14 +109,14 @@ Public Class MenuTrabajosTests
     ' Trabajo 5: guardar en MsSql con la clave de administrador; otra clave no guarda.
     <Fact>
     Public Sub Menu_GuardarBalanzasMsSql()
-        Using menu = NuevoMenu(cadena, Balanza("127.0.0.60", "1", 1), Balanza("127.0.0.61", "2", 1))
+        Using menu = NuevoMenu(Cadena, Balanza("127.0.0.60", "1", 1), Balanza("127.0.0.61", "2", 1))
             Ajustes.login = "MENU"
             Responder(Escribir("2410", "OK"), Pulsar("OK")) : menu.btnGuardarBalanzasMsSql.PerformClick()
             menu.Balanzas.RemoveAt(0)
             Responder(Escribir("1234", "OK"), Pulsar("OK")) : menu.btnGuardarBalanzasMsSql.PerformClick()
             menu.Close()
         End Using
-        Assert.Equal({"127.0.0.60", "127.0.0.61"}, PersistenciaMsSqlTests.Guardadas(cadena, "MENU"))
+        Assert.Equal({"127.0.0.60", "127.0.0.61"}, PersistenciaMsSqlTests.Guardadas(Cadena, "MENU"))
     End Sub
 
     ' Trabajo 6: los parámetros con las ayudas F4 sobre la base y el guardado de la cadena de conexión.
@@ -135,7 +133,7 @@ Public Class MenuTrabajosTests
             Responder(Pulsar("OK")) : f.btnGuardar.PerformClick()
             menu.Close()
         End Using
-        Assert.Equal((cadena, 1, "CARNES", "ADMIN"), (Ajustes.CadenaConexion, Ajustes.unineg, Ajustes.UniNegDescripcion, Ajustes.login))
+        Assert.Equal((Cadena, 1, "CARNES", "ADMIN"), (Ajustes.CadenaConexion, Ajustes.unineg, Ajustes.UniNegDescripcion, Ajustes.login))
     End Sub
 
 End Class

@@ -50,7 +50,7 @@ Public Class PersistenciaTests
 
 End Class
 
-<Collection("MenuSql")>
+<Collection("Entorno")>
 Public Class PersistenciaMsSqlTests
 
     Public Shared Function Guardadas(cadena As String, login As String) As String()
@@ -67,23 +67,23 @@ Public Class PersistenciaMsSqlTests
     <Fact>
     Public Sub Persistencia_MsSqlReemplazaLaCopiaDelLogin()
         Dim errorMsg As String = ""
-        Dim guardar = Function(login As String, balanzas As ScaleControl()) New PersistenciaMsSql(New ScaleControlSerializer, New PeldarexUtiles.Conexion(MenuSqlServidor.Cadena, "")).GuardarBalanzas(login, balanzas.ToList, errorMsg)
+        Dim guardar = Function(login As String, balanzas As ScaleControl()) New PersistenciaMsSql(New ScaleControlSerializer, New PeldarexUtiles.Conexion(Cadena, "")).GuardarBalanzas(login, balanzas.ToList, errorMsg)
         Assert.True(guardar("A", {Balanza("127.0.0.63", "1", 1), Balanza("127.0.0.64", "2", 1)}))
         Assert.True(guardar("B", {Balanza("127.0.0.65", "1", 1)}))
         Assert.True(guardar("A", {Balanza("127.0.0.66", "3", 1)}))
-        Assert.Equal({"127.0.0.66"}, Guardadas(MenuSqlServidor.Cadena, "A"))
-        Assert.Equal({"127.0.0.65"}, Guardadas(MenuSqlServidor.Cadena, "B"))
-        Assert.False(New PersistenciaMsSql(New ScaleControlSerializer, New PeldarexUtiles.Conexion(Utiles.CrearCadenaConexion("127.0.0.1,1", "ERP", "sa", "alvera"), "")).GuardarBalanzas("A", New List(Of ScaleControl), errorMsg))
+        Assert.Equal({"127.0.0.66"}, Guardadas(Cadena, "A"))
+        Assert.Equal({"127.0.0.65"}, Guardadas(Cadena, "B"))
+        Assert.False(New PersistenciaMsSql(New ScaleControlSerializer, New PeldarexUtiles.Conexion(SinServidor, "")).GuardarBalanzas("A", New List(Of ScaleControl), errorMsg))
         Assert.StartsWith("Error. No se pudo guardar balanzas en base de datos.", errorMsg)
     End Sub
 
     ' La cadena de conexión que arma Utiles y su prueba: abre contra el servidor, falla con otra clave o sin servidor.
     <Fact>
     Public Sub Persistencia_CrearCadenaYValidarConexion()
-        Assert.Equal("Data Source= 127.0.0.1,14336;Min Pool Size=0;Max Pool Size=10024;Pooling=true;Initial Catalog=ERP;Persist Security Info=False;User ID=sa;Password=alvera;Connect Timeout=40", MenuSqlServidor.Cadena)
-        Assert.True(Utiles.ValidarConexion(MenuSqlServidor.Cadena))
+        Assert.Equal("Data Source= 127.0.0.1,14336;Min Pool Size=0;Max Pool Size=10024;Pooling=true;Initial Catalog=ERP;Persist Security Info=False;User ID=sa;Password=alvera;Connect Timeout=40", Cadena)
+        Assert.True(Utiles.ValidarConexion(Cadena))
         Assert.False(Utiles.ValidarConexion(Utiles.CrearCadenaConexion("127.0.0.1,14336", "ERP", "sa", "otra")))
-        Assert.False(Utiles.ValidarConexion(Utiles.CrearCadenaConexion("127.0.0.1,1", "ERP", "sa", "alvera")))
+        Assert.False(Utiles.ValidarConexion(SinServidor))
     End Sub
 
 End Class

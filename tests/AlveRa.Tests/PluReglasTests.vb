@@ -2,12 +2,12 @@ Imports Xunit
 Imports AlveRa
 Imports EvteTia.System1
 
+<Collection("Entorno")>
 Public Class PluReglasTests
-    Implements IClassFixture(Of PluEntorno)
 
     Private Shared Function Articulos(Optional filtro As String = "", Optional codfam As Integer = 0, Optional codsub As Integer = 0,
                                       Optional tipo As Integer = 0, Optional articulo As String = "", Optional codlis As Integer = 1) As Integer()
-        Return PlusComun.ObtenerArticulos(PluEntorno.Conexion, codlis, filtro, codfam, codsub, tipo, articulo).Rows.Cast(Of DataRow).Select(Function(f) CInt(f("codalt"))).ToArray()
+        Return PlusComun.ObtenerArticulos(Conexion, codlis, filtro, codfam, codsub, tipo, articulo).Rows.Cast(Of DataRow).Select(Function(f) CInt(f("codalt"))).ToArray()
     End Function
 
     ' Weighable or not, and with expiry days (103 has 10) or not, picks the PLU kind; the row's barcode
@@ -16,7 +16,7 @@ Public Class PluReglasTests
     Public Sub Plu_ElTipoSegunPesableYVencimiento()
         Assert.Equal(EnumPluType.WeighableWithExpiration, PlusComun.CrearPluParametro(1, 100, EnumCodeBarFormat.EAN13, "20", 1, True, 5, "A").PluType)
         Assert.Equal(EnumPluType.UnweighableWithoutExpiration, PlusComun.CrearPluParametro(1, 100, EnumCodeBarFormat.EAN13, "20", 1, False, 0, "A").PluType)
-        Dim filas = PlusComun.ObtenerArticulos(PluEntorno.Conexion, 1, "", 0, 0, 0, "").Rows.Cast(Of DataRow).Where(Function(f) {101, 103}.Contains(CInt(f("codalt")))).ToList()
+        Dim filas = PlusComun.ObtenerArticulos(Conexion, 1, "", 0, 0, 0, "").Rows.Cast(Of DataRow).Where(Function(f) {101, 103}.Contains(CInt(f("codalt")))).ToList()
         Dim errores = ""
         Dim plus = PlusComun.ArmarPlus(filas, errores)
         Assert.Equal("", errores)
@@ -29,20 +29,20 @@ Public Class PluReglasTests
     ' the rest is sent. On a CSV scale the bad barcode is skipped too.
     <Fact>
     Public Sub Plu_FilaConPrecioOCodigoDeBarrasMalo_SeInformaYNoSeEnvia()
-        Using form As New FrmPlus(PluEntorno.Conexion, PluEntorno.Famadigi, PluEntorno.Modelo(PluEntorno.Famadigi), "", "", New EvteTia.Plu, New BraleNo.Plu80, New BraleNo.Plu60)
-            PluEntorno.Marcar(form.dgvDetalle, 1, "101", "104", "105")
-            Dim enviado = PluEntorno.Esperar(form.CargarPlusAsync())
+        Using form = Ayudante.Abrir(Function() New FrmPlus(Conexion, Famadigi, ModeloDe(Famadigi), "", "", New EvteTia.Plu, New BraleNo.Plu80, New BraleNo.Plu60))
+            Marcar(form.dgvDetalle, 1, "101", "104", "105")
+            Dim enviado = Esperar(form.CargarPlusAsync())
             Assert.True(enviado.Item1)
             Assert.Contains("PLU 104 SIN PRECIO: Error de codificación PLU", enviado.Item2)
             Assert.Contains("PLU 105 CODIGO MALO: Código de barras '2010500000000' (tipo 3) no válido.", enviado.Item2)
-            Assert.Contains("Cantidad de registros: 1", (PluEntorno.Esperar(form.LeerPlusAsync())).Item1)
-            PluEntorno.Marcar(form.dgvDetalle, 1, "104", "105")
-            Assert.False((PluEntorno.Esperar(form.CargarPlusAsync())).Item1)
+            Assert.Contains("Cantidad de registros: 1", (Esperar(form.LeerPlusAsync())).Item1)
+            Marcar(form.dgvDetalle, 1, "104", "105")
+            Assert.False((Esperar(form.CargarPlusAsync())).Item1)
             Dim errores = ""
             Assert.Single(PlusComun.ArmarPlusCsv(PlusComun.FilasMarcadas(form.dgvDetalle, form.dgvDetalleSeleccion), errores))
             Assert.Contains("PLU 105", errores)
             form.ToolStripMenuItemDesmarcarTodo.PerformClick()
-            Assert.Equal((False, "Seleccione al menos un PLU."), PluEntorno.Esperar(form.CargarPlusAsync()))
+            Assert.Equal((False, "Seleccione al menos un PLU."), Esperar(form.CargarPlusAsync()))
         End Using
     End Sub
 

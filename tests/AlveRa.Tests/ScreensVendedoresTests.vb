@@ -1,17 +1,17 @@
+Imports System.IO
 Imports System.Net
 Imports System.Reflection
 Imports Xunit
 Imports AlveRa
 Imports ObriTor
-Imports E = AlveRa.Tests.ScreensEntorno
 
 ' FrmVendedores (first commit) keeps its send functions private: they are called as its buttons call
 ' them, with the scale objects and FTP user the constructor stored.
-<Collection("Screens")>
+<Collection("Entorno")>
 Public Class ScreensVendedoresTests
 
     Private Shared Function Abrir(ip As IPAddress, Optional modelo As EnumScalesModel? = Nothing) As FrmVendedores
-        Dim form = E.Abrir(Function() New FrmVendedores(E.Conexion, ip, If(modelo, E.Modelo(ip)), "user", "pass", New EvteTia.Seller, New BraleNo.Seller80, New BraleNo.Seller60))
+        Dim form = Ayudante.Abrir(Function() New FrmVendedores(Conexion, ip, If(modelo, ModeloDe(ip)), "user", "pass", New EvteTia.Seller, New BraleNo.Seller80, New BraleNo.Seller60))
         form.TxbPasswordVend.Text = "1234"
         Return form
     End Function
@@ -27,43 +27,43 @@ Public Class ScreensVendedoresTests
     Private Shared Function Enviar(form As FrmVendedores, ip As IPAddress) As (Boolean, String)
         Dim args = If(Csv(form), {ip, Campo(form, "userFTP"), Campo(form, "passFTP"), Campo(form, "scaleSellerCsv")}, {ip, Campo(form, "scaleSeller")})
         Dim metodo = GetType(FrmVendedores).GetMethod(If(Csv(form), "EnviarDatosVendedoresCsvAsync", "EnviarDatosVendedoresAsync"), BindingFlags.NonPublic Or BindingFlags.Instance)
-        Return E.Esperar(CType(metodo.Invoke(form, args), Task(Of (Boolean, String))))
+        Return Esperar(CType(metodo.Invoke(form, args), Task(Of (Boolean, String))))
     End Function
 
     Private Shared Function Leer(form As FrmVendedores, ip As IPAddress) As (String, String)
-        If Csv(form) Then Return E.Esperar(FrmVendedores.LeerVendedoresBalanzaCsvAsync(ip, Campo(form, "userFTP"), Campo(form, "passFTP"), Campo(form, "scaleSellerCsv")))
-        Return E.Esperar(FrmVendedores.LeerVendedoresBalanzaAsStringAsync(ip, Campo(form, "scaleSeller")))
+        If Csv(form) Then Return Esperar(FrmVendedores.LeerVendedoresBalanzaCsvAsync(ip, Campo(form, "userFTP"), Campo(form, "passFTP"), Campo(form, "scaleSellerCsv")))
+        Return Esperar(FrmVendedores.LeerVendedoresBalanzaAsStringAsync(ip, Campo(form, "scaleSeller")))
     End Function
 
     Private Shared Function Limpiar(form As FrmVendedores, ip As IPAddress) As (Boolean, String)
-        If Csv(form) Then Return E.Esperar(FrmVendedores.LimpiarDatosCsvBalanzaAsync(ip, Campo(form, "userFTP"), Campo(form, "passFTP"), Campo(form, "scaleSellerCsv")))
-        Return E.Esperar(FrmVendedores.LimpiarDatosBalanzaAsync(ip, Campo(form, "scaleSeller")))
+        If Csv(form) Then Return Esperar(FrmVendedores.LimpiarDatosCsvBalanzaAsync(ip, Campo(form, "userFTP"), Campo(form, "passFTP"), Campo(form, "scaleSellerCsv")))
+        Return Esperar(FrmVendedores.LimpiarDatosBalanzaAsync(ip, Campo(form, "scaleSeller")))
     End Function
 
     ' Sellers 1 and 3 of the database go to each kind of scale (the CSV ones with the password) and come back.
     <Fact>
     Public Sub Vendedores_EnviaYLee_EnCadaTipoDeBalanza()
-        For Each ip In {E.Famadigi, E.Csv80, E.Csv60}
+        For Each ip In {Famadigi, Csv80, Csv60}
             Using form = Abrir(ip)
                 Assert.Equal(3, form.dgvDetalle.Rows.Count)
-                E.Marcar(form.dgvDetalle, 1, 3)
-                E.Ok(Enviar(form, ip), ip)
+                Marcar(form.dgvDetalle, 1, "1", "3")
+                Ok(Enviar(form, ip), ip)
                 Dim leido = Leer(form, ip)
                 Assert.Equal("", leido.Item2)
                 Assert.Contains("Cantidad de registros: 2", leido.Item1)
                 Assert.Contains("    03   PEDRO ROJAS", leido.Item1)
             End Using
         Next
-        Assert.Contains(",1234,", E.Memoria(E.Csv60, "sellers.csv"))
+        Assert.Contains(",1234,", File.ReadAllText(Memoria(Csv60, "sellers.csv")))
     End Sub
 
     <Fact>
     Public Sub Vendedores_Limpia_EnCadaTipoDeBalanza()
-        For Each ip In {E.Famadigi, E.Csv80, E.Csv60}
+        For Each ip In {Famadigi, Csv80, Csv60}
             Using form = Abrir(ip)
                 form.ToolStripMenuItemMarcarTodo.PerformClick()
-                E.Ok(Enviar(form, ip), ip)
-                E.Ok(Limpiar(form, ip), ip)
+                Ok(Enviar(form, ip), ip)
+                Ok(Limpiar(form, ip), ip)
                 Assert.Contains("no tiene vendedores", Leer(form, ip).Item2)
             End Using
         Next
@@ -72,17 +72,17 @@ Public Class ScreensVendedoresTests
     ' Nothing ticked and a code out of range send nothing; a scale that does not answer is reported.
     <Fact>
     Public Sub Vendedores_Errores()
-        Using form = Abrir(E.Famadigi)
-            Assert.StartsWith("Seleccione al menos", Enviar(form, E.Famadigi).Item2)
-            E.Cambiar(form.dgvDetalle, 0, "codven", 99)
-            E.Marcar(form.dgvDetalle, 99)
-            Assert.Contains("entre 1 y 98", Enviar(form, E.Famadigi).Item2)
+        Using form = Abrir(Famadigi)
+            Assert.StartsWith("Seleccione al menos", Enviar(form, Famadigi).Item2)
+            Cambiar(form.dgvDetalle, 0, "codven", 99)
+            Marcar(form.dgvDetalle, 1, "99")
+            Assert.Contains("entre 1 y 98", Enviar(form, Famadigi).Item2)
         End Using
         For Each modelo In {EnumScalesModel.DI_15p, EnumScalesModel.DIGI_SM_60}
-            Using form = Abrir(E.Muda, modelo)
-                E.Marcar(form.dgvDetalle, 1)
-                Assert.False(Enviar(form, E.Muda).Item1)
-                Assert.NotEqual("", Leer(form, E.Muda).Item2)
+            Using form = Abrir(Muda, modelo)
+                Marcar(form.dgvDetalle, 1, "1")
+                Assert.False(Enviar(form, Muda).Item1)
+                Assert.NotEqual("", Leer(form, Muda).Item2)
             End Using
         Next
     End Sub

@@ -2,10 +2,10 @@ Imports System.IO
 Imports System.Net
 Imports Xunit
 Imports AlveRa
-Imports E = AlveRa.Tests.ValesEntorno
+Imports E = AlveRa.Tests.ValesAyudante
 
+<Collection("Entorno")>
 Public Class ValesLectorTests
-    Implements IClassFixture(Of ValesEntorno)
 
     Const EncabezadoCsv = "Node,Offline,VoucherNumber,Date,SellerCode,TotalQuantity"
     Const DetalleCsv = "Node,Offline,VoucherNumber,Line,PluCode,Deleted,Quantity,Weight,UnitPrice,Price"
@@ -28,27 +28,27 @@ Public Class ValesLectorTests
         E.Preparar("127.0.0.33", ("F81.DAT", apagada))
         Dim balanzas As New List(Of ScaleControl) From {E.Balanza("127.0.0.30", 1), E.Balanza("127.0.0.31", 3), E.Balanza("127.0.0.33", 1, False)}
 
-        Dim corrida = E.Lector(E.Cadena, balanzas, Function(log) log.Contains("Balanza (127.0.0.30): No tiene vales pendientes.") AndAlso
+        Dim corrida = E.Lector(Cadena, balanzas, Function(log) log.Contains("Balanza (127.0.0.30): No tiene vales pendientes.") AndAlso
                                                                  log.Contains("Balanza (127.0.0.31): No tiene vales pendientes."))
         Dim menu = corrida.Item1
         Assert.True(Estado(menu, "127.0.0.30").Ok And Estado(menu, "127.0.0.31").Ok)
         E.Detener(menu, False)
 
-        Assert.Equal("E2", File.ReadAllText(E.Memoria("127.0.0.30", "F92.DAT")))
-        Assert.Equal("E2", File.ReadAllText(E.Memoria("127.0.0.30", "F82.DAT")))
-        Assert.Equal("E2", File.ReadAllText(E.Memoria("127.0.0.30", "F81.DAT")))
-        Assert.Equal(EncabezadoCsv, File.ReadAllText(E.Memoria("127.0.0.31", "rtt0uall.csv")).Trim())
-        Assert.Equal(apagada, File.ReadAllText(E.Memoria("127.0.0.33", "F81.DAT")))
+        Assert.Equal("E2", File.ReadAllText(Memoria("127.0.0.30", "F92.DAT")))
+        Assert.Equal("E2", File.ReadAllText(Memoria("127.0.0.30", "F82.DAT")))
+        Assert.Equal("E2", File.ReadAllText(Memoria("127.0.0.30", "F81.DAT")))
+        Assert.Equal(EncabezadoCsv, File.ReadAllText(Memoria("127.0.0.31", "rtt0uall.csv")).Trim())
+        Assert.Equal(apagada, File.ReadAllText(Memoria("127.0.0.33", "F81.DAT")))
         Dim notas = E.Consulta("SELECT balanza, vale, total, vendedor FROM venNotasPedido WHERE balanza IN (30, 31, 33) ORDER BY vale")
         Assert.Equal({"30 11 1500 7", "30 12 2300 7", "31 21 2500 3", "31 22 990 4"},
                      notas.Rows.Cast(Of DataRow).Select(Function(r) $"{r(0)} {r(1)} {CDec(r(2)):0} {r(3)}"))
 
         E.Preparar("127.0.0.30", ("F81.DAT", E.Bloque(11, 1, 101, 1500) & "E2"))
-        corrida = E.Lector(E.Cadena, balanzas, Function(log) log.Contains("Se ha eliminado exitosamente el vale (11) de la balanza (127.0.0.30)."))
+        corrida = E.Lector(Cadena, balanzas, Function(log) log.Contains("Se ha eliminado exitosamente el vale (11) de la balanza (127.0.0.30)."))
         menu = corrida.Item1
         E.Detener(menu, False)
         Assert.Contains("El numero de vale (11), ip (127.0.0.30). Ya existe registrado en base de datos.", corrida.Item2)
-        Assert.Equal("E2", File.ReadAllText(E.Memoria("127.0.0.30", "F81.DAT")))
+        Assert.Equal("E2", File.ReadAllText(Memoria("127.0.0.30", "F81.DAT")))
         Assert.Equal(4, E.Consulta("SELECT COUNT(*) FROM venNotasPedido WHERE balanza IN (30, 31)").Rows(0)(0))
     End Sub
 
@@ -60,14 +60,14 @@ Public Class ValesLectorTests
         E.Preparar("127.0.0.30", ("F81.DAT", f81))
         Dim balanzas As New List(Of ScaleControl) From {E.Balanza("127.0.0.30", 1), E.Balanza("127.0.0.32", 1)}
 
-        Dim corrida = E.Lector(E.Cadena.Replace("14370", "14379"), balanzas, Function(log) log.Contains("Error lectura vales balanza (127.0.0.32)."))
+        Dim corrida = E.Lector(SinServidor, balanzas, Function(log) log.Contains("Error lectura vales balanza (127.0.0.32)."))
         Dim menu = corrida.Item1
         E.Detener(menu, True)
 
         Assert.Contains("Error, al crear Nota de Pedido de la balanza 127.0.0.30.", corrida.Item2)
         Assert.False(Estado(menu, "127.0.0.30").Ok)
         Assert.Contains("Error, al crear Nota de Pedido de la balanza.", Estado(menu, "127.0.0.30").UltimoError)
-        Assert.Equal(f81, File.ReadAllText(E.Memoria("127.0.0.30", "F81.DAT")))
+        Assert.Equal(f81, File.ReadAllText(Memoria("127.0.0.30", "F81.DAT")))
         Assert.False(Estado(menu, "127.0.0.32").Ok)
         Assert.Contains("No hubo respuesta de la balanza", Estado(menu, "127.0.0.32").UltimoError)
     End Sub
@@ -86,7 +86,7 @@ Public Class ValesLectorTests
             csv.Details.Add(New BraleNo.VoucherCsvDetail With {.NroItem = linea.Item1, .CodigoPLU = linea.Item2, .Eliminado = linea.Item3, .Cantidad = 1, .Peso = 500, .PrecioPorKilo = 2 * linea.Item4, .PrecioVenta = linea.Item4})
         Next
         Dim ip = IPAddress.Parse("127.0.0.36")
-        Dim gestor As New ValesPeldarexGestorBd(E.Cadena)
+        Dim gestor As New ValesPeldarexGestorBd(Cadena)
         Assert.True((Await gestor.CrearNotaPedido(New ValesPeldarexConvertidorEnDataTable(famadigi, ip, 1, 2, 3, "BALANZAS", 36))).Item1)
         Assert.True((Await gestor.CrearNotaPedidoCsv(New ValesCsvPeldarexConvertidorEnDataTable(csv, ip, 1, 2, 3, "BALANZAS", 36))).Item1)
 
@@ -110,16 +110,15 @@ Public Class ValesLectorTests
         E.Preparar("127.0.0.34", ("rtt0uall.csv", $"{EncabezadoCsv}{vbLf}1,0,61,2024-05-15 11:00:00,3,2{vbLf}1,1,62,2024-05-15 11:05:00,4,1{vbLf}"),
                    ("rtb0uall.csv", $"{DetalleCsv}{vbLf}1,0,61,1,101,0,1,500,3000,1500{vbLf}1,0,61,2,102,1,1,250,4000,1000{vbLf}1,1,62,1,103,0,1,0,990,990{vbLf}"))
         E.Preparar("127.0.0.35", ("F81.DAT", E.Bloque(61, 1, 101, 1500) & E.Bloque(61, 2, 102, 1000, True) & E.Bloque(62, 1, 103, 990) & "E2"))
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
         For Each escala In {E.Balanza("127.0.0.34", 4), E.Balanza("127.0.0.35", 1)}
-            Using form As New FrmVales(New PeldarexUtiles.Conexion(E.Cadena, ""), escala, New EvteTia.Voucher, New BraleNo.Voucher80, New BraleNo.Voucher60)
+            Using form = Abrir(Function() New FrmVales(Conexion, escala, New EvteTia.Voucher, New BraleNo.Voucher80, New BraleNo.Voucher60))
                 Assert.False(form.IsClosed)
-                Dim leido = E.Resultado(form.LeerValesAsync())
+                Dim leido = Esperar(form.LeerValesAsync())
                 Assert.Equal("", leido.Item2)
                 Assert.Equal({"61 1 1500", "62 1 990"}, leido.Item1.Rows.Cast(Of DataRow).Select(Function(r) $"{r("vale")} {r("lineas")} {r("monto")}"))
                 Assert.Equal(If(escala.Modelo = 4, 4, 7), leido.Item1.Rows(1)("vendedor"))
-                Assert.Equal((True, ""), E.Resultado(form.LimpiarValesAsync()))
-                Assert.StartsWith("Datos de entrada indican que la balanza no tiene voucher", E.Resultado(form.LeerValesAsync()).Item2)
+                Assert.Equal((True, ""), Esperar(form.LimpiarValesAsync()))
+                Assert.StartsWith("Datos de entrada indican que la balanza no tiene voucher", Esperar(form.LeerValesAsync()).Item2)
             End Using
         Next
     End Sub

@@ -242,19 +242,15 @@ Partial Public Class FrmPlus
     End Sub
 
     Private Sub dgvDetalle_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDetalle.CellDoubleClick
-        ' Un doble clic en el encabezado (fila -1) lanza y no cambia nada.
-        Try
-            dgvDetalle.Item(dgvDetalleSeleccion.Index, e.RowIndex).Value = Not dgvDetalle.Item(dgvDetalleSeleccion.Index, e.RowIndex).Value
-        Catch ex As Exception
-        End Try
+        AlternarSeleccion(dgvDetalle, dgvDetalleSeleccion.Index, e.RowIndex)
     End Sub
 
     Private Sub ToolStripMenuItemMarcarTodo_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemMarcarTodo.Click
-        Marcar(dgvDetalle, dgvDetalleSeleccion, True)
+        MarcarTodo(dgvDetalle, dgvDetalleSeleccion.Index, True)
     End Sub
 
     Private Sub ToolStripMenuItemDesmarcarTodo_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemDesmarcarTodo.Click
-        Marcar(dgvDetalle, dgvDetalleSeleccion, False)
+        MarcarTodo(dgvDetalle, dgvDetalleSeleccion.Index, False)
     End Sub
 
     ''' <summary>

@@ -203,19 +203,15 @@ Partial Public Class FrmPlusMasivos
     End Sub
 
     Private Sub ToolStripMenuItemDgvBalanzasMarcarTodo_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemDgvBalanzasMarcarTodo.Click
-        Marcar(dgvBalanzas, dgvBalanzasSeleccion, True)
+        MarcarTodo(dgvBalanzas, dgvBalanzasSeleccion.Index, True)
     End Sub
 
     Private Sub ToolStripMenuItemDgvBalanzasDesmarcarTodo_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemDgvBalanzasDesmarcarTodo.Click
-        Marcar(dgvBalanzas, dgvBalanzasSeleccion, False)
+        MarcarTodo(dgvBalanzas, dgvBalanzasSeleccion.Index, False)
     End Sub
 
     Private Sub dgvBalanzas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvBalanzas.CellDoubleClick
-        ' Un doble clic en el encabezado (fila -1) lanza y no cambia nada.
-        Try
-            dgvBalanzas.Item(dgvBalanzasSeleccion.Index, e.RowIndex).Value = Not dgvBalanzas.Item(dgvBalanzasSeleccion.Index, e.RowIndex).Value
-        Catch ex As Exception
-        End Try
+        AlternarSeleccion(dgvBalanzas, dgvBalanzasSeleccion.Index, e.RowIndex)
     End Sub
 
 #End Region
@@ -276,18 +272,15 @@ Partial Public Class FrmPlusMasivos
     End Sub
 
     Private Sub dgvDetalle_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDetalle.CellDoubleClick
-        Try
-            dgvDetalle.Item(dgvDetalleSeleccion.Index, e.RowIndex).Value = Not dgvDetalle.Item(dgvDetalleSeleccion.Index, e.RowIndex).Value
-        Catch ex As Exception
-        End Try
+        AlternarSeleccion(dgvDetalle, dgvDetalleSeleccion.Index, e.RowIndex)
     End Sub
 
     Private Sub ToolStripMenuItemMarcarTodo_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemMarcarTodo.Click
-        Marcar(dgvDetalle, dgvDetalleSeleccion, True)
+        MarcarTodo(dgvDetalle, dgvDetalleSeleccion.Index, True)
     End Sub
 
     Private Sub ToolStripMenuItemDesmarcarTodo_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemDesmarcarTodo.Click
-        Marcar(dgvDetalle, dgvDetalleSeleccion, False)
+        MarcarTodo(dgvDetalle, dgvDetalleSeleccion.Index, False)
     End Sub
 
     ''' <summary>

@@ -78,12 +78,6 @@ ORDER BY a.codalt"
         End Try
     End Sub
 
-    Public Sub Marcar(dgv As DataGridView, columna As DataGridViewColumn, valor As Boolean)
-        For Each itm As DataGridViewRow In dgv.Rows
-            itm.Cells(columna.Index).Value = valor
-        Next
-    End Sub
-
     Public Function FilasMarcadas(dgv As DataGridView, columna As DataGridViewColumn) As List(Of DataRow)
         Dim filas As New List(Of DataRow)
         For Each itm As DataGridViewRow In dgv.Rows

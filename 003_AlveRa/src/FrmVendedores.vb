@@ -89,7 +89,7 @@ Public Class FrmVendedores
         Filtrar(gestorBd)
         ' The password box is shown only for the CSV models, whose sends carry a password.
         ' It starts empty either way.
-        If modelScale = EnumScalesModel.DIGI_SM_120 Or modelScale = EnumScalesModel.DIGI_SM_60 Then
+        If EsCsv(modelScale) Then
             LblPasswordVend.Visible = True
             TxbPasswordVend.Visible = True
             TxbPasswordVend.Text = ""
@@ -268,7 +268,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         ' DIGI_SM_120 and DIGI_SM_60 are reached through CSV files over FTP with the stored credentials; other
         ' models go directly through scaleSeller. An empty Item2 means success, and Item1 then
         ' holds the report text.
-        If modelScale = EnumScalesModel.DIGI_SM_120 Or modelScale = EnumScalesModel.DIGI_SM_60 Then
+        If EsCsv(modelScale) Then
             Dim result = Await Me.LeerVendedoresBalanzaCsvAsync(ip, userFTP, passFTP, scaleSellerCsv)
             If String.IsNullOrEmpty(result.Item2) Then
                 Dim frmVisorTxxt As New FrmVisorTexto("VENDEDORES", $"BALANZA '{ip.ToString}'", result.Item1)
@@ -293,7 +293,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         If ProgressBarX1.Visible = True Then Exit Sub
         ActivateProgressBar(True)
 
-        If modelScale = EnumScalesModel.DIGI_SM_120 Or modelScale = EnumScalesModel.DIGI_SM_60 Then
+        If EsCsv(modelScale) Then
             Dim err = Await Me.LimpiarDatosCsvBalanzaAsync(ip, userFTP, passFTP, scaleSellerCsv)
             If err.Item1 Then
                 MessageBox.Show("Eliminado exitoso", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -314,7 +314,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
     Private Async Sub btnCargar_Click(sender As Object, e As EventArgs) Handles btnCargar.Click
         If ProgressBarX1.Visible = True Then Exit Sub
         ActivateProgressBar(True)
-        If modelScale = EnumScalesModel.DIGI_SM_120 Or modelScale = EnumScalesModel.DIGI_SM_60 Then
+        If EsCsv(modelScale) Then
             ' Only the CSV models need a password. The bar is switched off before returning, or the
             ' busy check would block every later click.
             If TxbPasswordVend.Text = "" Then

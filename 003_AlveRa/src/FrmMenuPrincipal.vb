@@ -31,13 +31,15 @@ Public Class FrmMenuPrincipal
                                                ActualizarProgressBar()
                                            End Sub, cancellationToken)
     ''' <summary>
-    ''' Checks the database every 5 seconds. The check itself runs inside Invoke, on the UI thread.
-    ''' Errors, such as invoking on a closed form, are swallowed and the loop tries again.
+    ''' Checks the database every 5 seconds. The check is posted with BeginInvoke, so it runs on the UI
+    ''' thread from the first pass (under Mono, Invoke runs it on this task's thread while the form's
+    ''' handle is still being created). Errors, such as posting to a closed form, are swallowed and the
+    ''' loop tries again.
     ''' </summary>
     Public TaskActualizarEstadoConexion As New Task(Sub()
                                                         Do Until cancellationToken.IsCancellationRequested
                                                             Try
-                                                                Me.Invoke(Sub()
+                                                                Me.BeginInvoke(Sub()
                                                                               ConexionBdOk = Utiles.ValidarConexion(My.Settings.CadenaConexion)
                                                                           End Sub)
                                                             Catch ex As Exception

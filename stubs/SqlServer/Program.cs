@@ -169,7 +169,7 @@ class TdsSession
             return Encoding.Unicode.GetString(bytes);
         }
         string user = Field(40), password = Field(44, true), database = Field(68);
-        if (user != Program.User || password != Program.Password)
+        if (!string.Equals(user, Program.User, StringComparison.OrdinalIgnoreCase) || password != Program.Password)
         {
             w.Error(18456, 14, $"Login failed for user '{user}'.");
             w.Done(0x0002, 0, 0);

@@ -14,6 +14,44 @@ Public Class MenuTrabajosTests
         Return String.Join(" ", balanzas.Select(Function(b) $"{b.Ip}/{b.IdBalanza}/{b.SucursalCodigo}"))
     End Function
 
+    ' El inicio, como lo hace el usuario: AlveRa.exe en su propio proceso, con una conexión que funciona y dos
+    ' balanzas guardadas en los ajustes de usuario (los de Mono, bajo un HOME propio), sigue abierto en 10 de 10 inicios.
+    <Fact>
+    Public Sub Menu_Inicio()
+        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AlveRa.exe")
+        Dim home = Path.Combine(Path.GetTempPath(), "alvera-inicio-" & Guid.NewGuid().ToString("N"))
+        Dim hash = String.Concat(System.Security.Cryptography.SHA1.Create().ComputeHash(Text.Encoding.UTF8.GetBytes("file://" & exe)).Select(Function(b) b.ToString("x2")))
+        Dim carpeta = Directory.CreateDirectory(Path.Combine(home, ".local", "share", "AlveRa", "AlveRa.exe_Url_" & hash)).FullName
+        Dim errorMsg As String = ""
+        Dim balanzas = String.Concat({Balanza("127.0.0.40", "1", 1), Balanza("127.0.0.43", "2", 1)}.Select(Function(b) New ScaleControlSerializer().Serialize(b, errorMsg) & "|"))
+        Dim tipo = ", System, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089"
+        Dim config = <configuration>
+                         <configSections>
+                             <sectionGroup name="userSettings" type=<%= "System.Configuration.UserSettingsGroup" & tipo %>>
+                                 <section name="AlveRa.My.MySettings" type=<%= "System.Configuration.ClientSettingsSection" & tipo %>/>
+                             </sectionGroup>
+                         </configSections>
+                         <userSettings>
+                             <AlveRa.My.MySettings>
+                                 <setting name="CadenaConexion" serializeAs="String"><value><%= Cadena %></value></setting>
+                                 <setting name="BalanzasSerializadas" serializeAs="String"><value><%= balanzas %></value></setting>
+                             </AlveRa.My.MySettings>
+                         </userSettings>
+                     </configuration>
+        config.Save(Path.Combine(carpeta, "user.config"))
+        Dim info As New ProcessStartInfo("mono", $"""{exe}""") With {.WorkingDirectory = Path.GetDirectoryName(exe), .UseShellExecute = False}
+        info.EnvironmentVariables("HOME") = home
+        info.EnvironmentVariables.Remove("XDG_DATA_HOME")
+        For inicio = 1 To 10
+            Using programa = Process.Start(info)
+                Threading.Thread.Sleep(5000)
+                Assert.False(programa.HasExited, $"El inicio {inicio} terminó solo.")
+                programa.Kill()
+                programa.WaitForExit()
+            End Using
+        Next
+    End Sub
+
     ' Trabajo 1: el diálogo (con la ayuda F4 de sucursal), el ping y el guardado; una IP repetida pregunta y "Sí" aborta.
     <Fact>
     Public Sub Menu_AgregarBalanza()
@@ -125,7 +163,8 @@ Public Class MenuTrabajosTests
         Using menu = NuevoMenu(""), f As New FrmParametros(menu)
             f.Show()
             f.txtCnxMaestraDataSource.Text = "127.0.0.1,14336" : f.txtCnxMaestraInitialCatalog.Text = "ERP"
-            f.txtCnxMaestraUser.Text = "sa" : f.txtCnxMaestraPass.Text = "alvera"
+            ' Usuario es CharacterCasing.Upper: el "sa" que se escribe queda "SA".
+            f.txtCnxMaestraUser.Text = "SA" : f.txtCnxMaestraPass.Text = "alvera"
             For Each txt In {f.txtLocal, f.txtUnineg, f.txtBodega, f.txtLogin}
                 Responder(Pulsar("Aceptar")) : Disparar(txt, "OnKeyDown", New KeyEventArgs(Keys.F4))
             Next
@@ -133,7 +172,7 @@ Public Class MenuTrabajosTests
             Responder(Pulsar("OK")) : f.btnGuardar.PerformClick()
             menu.Close()
         End Using
-        Assert.Equal((Cadena, 1, "CARNES", "ADMIN"), (Ajustes.CadenaConexion, Ajustes.unineg, Ajustes.UniNegDescripcion, Ajustes.login))
+        Assert.Equal((Utiles.CrearCadenaConexion("127.0.0.1,14336", "ERP", "SA", "alvera"), 1, "CARNES", "ADMIN"), (Ajustes.CadenaConexion, Ajustes.unineg, Ajustes.UniNegDescripcion, Ajustes.login))
     End Sub
 
 End Class

@@ -286,25 +286,14 @@ Partial Public Class FrmPlus
     Private Async Sub btnBalanzaLeer_Click(sender As Object, e As EventArgs) Handles btnBalanzaLeer.Click
         If ProgressBarX1.Visible = True Then Exit Sub
         ActivateProgressBar(True)
-        Dim result = Await LeerPlusAsync()
-        If String.IsNullOrEmpty(result.Item2) Then
-            Dim frmVisorTxxt As New FrmVisorTexto("PLUS", $"BALANZA '{ip.ToString}'", result.Item1)
-            frmVisorTxxt.Show()
-        Else
-            MessageBox.Show(result.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End If
+        MostrarReporte("PLUS", ip, Await LeerPlusAsync())
         ActivateProgressBar(False)
     End Sub
 
     Private Async Sub btnBalanzaLimpiar_Click(sender As Object, e As EventArgs) Handles btnBalanzaLimpiar.Click
         If ProgressBarX1.Visible = True Then Exit Sub
         ActivateProgressBar(True)
-        Dim resultado = Await LimpiarPlusAsync()
-        If resultado.Item1 Then
-            MessageBox.Show("Eliminado exitoso", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        Else
-            MessageBox.Show(resultado.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End If
+        MostrarResultado(Await LimpiarPlusAsync(), "Eliminado exitoso")
         ActivateProgressBar(False)
     End Sub
 

@@ -44,7 +44,7 @@ namespace EvteTia
                 if (!mainProcessResult1.isSuccess)
                     throw new Exception($"Error. El proceso de eliminado de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.errorMsg);
                 // Without a result file the clear counts as failed, even if the process finished.
-                if (!File.Exists(resultFilePath))
+                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
                     throw new Exception("Error. El proceso de eliminado de departamentos no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
                 result.isSuccess = true;

@@ -77,12 +77,12 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de envio de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.Item2);
 
                 // Check result   
-                if (!System.IO.File.Exists(resultFilePath))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
+                if (!System.IO.File.Exists(resultFilePath) || !System.IO.File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
                     throw new Exception($"Error en el proceso de envio de grupos. Revisar conexión e intentar de nuevo.");
 
 
 
-                // Only the presence of the result file is checked, not its value.
+                // The result file must end in ":0"; ":1" is an incomplete operation.
                 result = true;
             }
             catch (Exception e)

@@ -56,7 +56,7 @@ namespace EvteTia
 
 
                 // Check result
-                if (!System.IO.File.Exists(resultFilePath))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
+                if (!System.IO.File.Exists(resultFilePath) || !System.IO.File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
                     throw new Exception($"Error. El proceso de eliminado de teclas no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
 
@@ -67,7 +67,7 @@ namespace EvteTia
             {
                 errMsg = e.Message;
             }
-            // Returns true only when the command finished in time and wrote a result file.
+            // Returns true only when the command finished in time and wrote a result file ending in ":0".
             return await Task.FromResult((result, errMsg));
         }
 

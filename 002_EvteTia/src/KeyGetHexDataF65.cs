@@ -64,7 +64,7 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de lectura de teclas digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.Item2);
 
                 // Check result
-                if (!System.IO.File.Exists(resultFilePath))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
+                if (!System.IO.File.Exists(resultFilePath) || !System.IO.File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
                     throw new Exception($"Error. El proceso de lectura de teclas no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
 

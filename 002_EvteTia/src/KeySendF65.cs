@@ -72,12 +72,12 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de asignación de teclas digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.Item2);
 
                 // Check result       
-                if (!System.IO.File.Exists(resultFilePath))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
+                if (!System.IO.File.Exists(resultFilePath) || !System.IO.File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
                     throw new Exception($"Error en el proceso de asignacion envios teclas. Revisar conexión e intentar de nuevo.");
 
 
 
-                // Success means only that the result file appeared; its value is not read.
+                // Success means the result file appeared and ends in ":0".
                 result = true;
             }
             catch (Exception e)

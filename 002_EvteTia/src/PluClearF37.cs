@@ -8,7 +8,7 @@ namespace EvteTia
 {
     /// <summary>
     /// Runs the external transfer tool to clear the PLU records stored on one scale. The tool's
-    /// output is not read; only the presence of the "result" file counts as success.
+    /// output is not read; only a "result" file ending in ":0" counts as success.
     /// </summary>
     internal class PluClearF37
     {
@@ -47,7 +47,7 @@ namespace EvteTia
 
                 // The process can finish without the scale answering; a missing "result" file is
                 // the only sign of that.
-                if (!File.Exists(resultFilePath)) throw new Exception("Error. El proceso de eliminado de PLUs no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
+                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0")) throw new Exception("Error. El proceso de eliminado de PLUs no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
                 result.ExecutionOk = true;
             }

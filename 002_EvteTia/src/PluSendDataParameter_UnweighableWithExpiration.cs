@@ -169,10 +169,10 @@ namespace EvteTia
                 Status_1_PLU = "9501"; Status_2_PLU = "9D2101";
 
                 //Precio
-                if (price < 1)
-                    throw new Exception(string.Format("Error, no es posible codificar PLU con código '{0}', el precio debe estar entre (1-{1}).", NumberPlu, int.MaxValue));
-                // The price is also zero-padded decimal; values above 99999999 produce more than 8
-                // characters and shift every later field.
+                if (price < 1 || price > 99999999)
+                    throw new Exception(string.Format("Error, no es posible codificar PLU con código '{0}', el precio debe estar entre (1-{1}).", NumberPlu, 99999999));
+                // The price is zero-padded decimal; the 99999999 limit keeps it to the 8 characters, so
+                // no later field shifts.
                 Price = price.ToString().PadLeft(8, '0');
 
                 //Elementos fijos

@@ -162,8 +162,8 @@ namespace EvteTia
                 Status_1_PLU = "9401"; Status_2_PLU = "7D2009";
 
                 //Precio
-                if (price < 1)
-                    throw new Exception(string.Format("Error, no es posible codificar PLU con código '{0}', el precio debe estar entre (1-{1}).", NumberPlu, int.MaxValue));
+                if (price < 1 || price > 99999999)
+                    throw new Exception(string.Format("Error, no es posible codificar PLU con código '{0}', el precio debe estar entre (1-{1}).", NumberPlu, 99999999));
                 // These type markers are the ones PluRawData_WeighableWithExpiration requires, so
                 // records built here pass its type checks.
                 Price = price.ToString().PadLeft(8, '0');

@@ -154,10 +154,10 @@ namespace EvteTia
                 Status_2_PLU = "1D2000";
 
                 //Precio
-                if (price < 1)
-                    throw new Exception(string.Format("Error, no es posible codificar PLU con código '{0}', el precio debe estar entre (1-{1}).", NumberPlu, int.MaxValue));
-                // The price is zero-padded decimal text with no upper bound, so large prices
-                // lengthen the record.
+                if (price < 1 || price > 99999999)
+                    throw new Exception(string.Format("Error, no es posible codificar PLU con código '{0}', el precio debe estar entre (1-{1}).", NumberPlu, 99999999));
+                // The price is zero-padded decimal text of at most 8 digits, so the record keeps its
+                // length.
                 Price = price.ToString().PadLeft(8, '0');
 
                 //Tipo de etiqueta (1 Byte)

@@ -133,7 +133,7 @@ namespace EvteTia
             catch (Exception ex)
             {
                 // Keeps earlier errors by appending the new message after them.
-                voucherDataDecode.Error = $"{voucherDataDecode.Error} /r/n {ex.Message}";
+                voucherDataDecode.Error = $"{voucherDataDecode.Error}\r\n{ex.Message}";
             }
         }
 

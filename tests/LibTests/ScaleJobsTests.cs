@@ -166,6 +166,12 @@ public class ScaleJobsTests
         Assert.Contains("mayor a cero", (await new PelriRia.Voucher().ClearBuffer(ip, -1)).Item2);
         Assert.Contains("El número de linea debe ser mayor a cero", (await new PelriRia.Voucher().ClearBuffer(ip, 5, 0)).Item2);
 
+        // Files the scale can't store: the tool answers ":1", an incomplete operation, which is no success.
+        foreach (var file in new[] { "F35.DAT", "F65.DAT" }) Directory.CreateDirectory(Path.Combine(Dir, "127.0.0.19", file));
+        Assert.Equal((false, "Error en el proceso de envio de grupos. Revisar conexión e intentar de nuevo."), await new Group().SendF35Async(ip, new List<GroupSendDataParameter> { new(7, 3, "Quesos") }));
+        Assert.Equal((false, "Error en el proceso de asignacion envios teclas. Revisar conexión e intentar de nuevo."), await new Key().SendF65Async(ip, new List<KeySendDataParameter> { new(5, 123, EnumKeyFunctionType.Plu) }));
+        Assert.Contains("eliminado de teclas no se realizó con exito", (await new Key().ClearBufferF65Async(ip)).Item2);
+
         var famadigi = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Famadigi.fm");
         File.Move(famadigi, famadigi + ".off");
         try

@@ -30,10 +30,9 @@ namespace ObriTor.Helpers
                 if (!IPAddress.TryParse(ip, out var ipAddress))
                     throw new Exception("IP no válida. " + ip);
 
-                var pinger = new Ping();
-
                 // At most two attempts of 2000 ms each, so an unreachable address blocks for about
                 // 4 seconds.
+                using (var pinger = new Ping())
                 for (int i = 1; i <= 2; i++)
                 {
                     PingReply reply = pinger.Send(ipAddress, 2000);
@@ -84,8 +83,7 @@ namespace ObriTor.Helpers
                     if (!IPAddress.TryParse(ip, out var ipAddress))
                         throw new Exception("IP no válida. " + ip);
 
-                    var pinger = new Ping();
-
+                    using (var pinger = new Ping())
                     for (int i = 1; i <= 2; i++)
                     {
                         PingReply reply = pinger.Send(ipAddress, 2000);

@@ -225,19 +225,23 @@ namespace ObriTor.Helpers
                     // killed.
                     using (var logWriter = new StreamWriter(logPath, true))
                     {
+                        var logClosed = false;
                         void LogData(string data, string prefix = "OUT")
                         {
-                            if (!string.IsNullOrEmpty(data))
+                            lock (logWriter)
                             {
-                                logWriter.WriteLine($"[{DateTime.Now:HH:mm:ss.fff}] {prefix}: {data}");
-                                logWriter.Flush();
+                                if (!logClosed && !string.IsNullOrEmpty(data))
+                                {
+                                    logWriter.WriteLine($"[{DateTime.Now:HH:mm:ss.fff}] {prefix}: {data}");
+                                    logWriter.Flush();
+                                }
                             }
                         }
 
                         // Подписываемся на события
                         process.OutputDataReceived += (sender, e) => LogData(e.Data);
                         // These handlers run on other threads and share logWriter with the command
-                        // loop; writes are not locked.
+                        // loop, so writes take its lock; lines that come after the log is closed are dropped.
                         process.ErrorDataReceived += (sender, e) => LogData(e.Data, "ERR");
 
                         // Начинаем асинхронное чтение потоков сразу
@@ -286,14 +290,15 @@ namespace ObriTor.Helpers
                             result.isSuccess = process.ExitCode == 0;
                             result.errorMsg = result.isSuccess ? "Success" : "FTP operation failed";
                         }
+                        lock (logWriter) logClosed = true;
                     }
                 }
             }
             catch (Exception ex)
             {
                 // Appends to the log from a new handle; if the log path itself is what failed,
-                // this call throws out of the method.
-                File.AppendAllText(logPath, $"[{DateTime.Now:HH:mm:ss.fff}] EXCEPTION: {ex.Message}\n");
+                // the error is still returned.
+                try { File.AppendAllText(logPath, $"[{DateTime.Now:HH:mm:ss.fff}] EXCEPTION: {ex.Message}\n"); } catch (Exception) { }
                 result.errorMsg = "System error: " + ex.Message;
             }
 

@@ -84,22 +84,22 @@ ORDER BY coddep", txtFiltro.Text, dgvDetalle, lblInfo, "departamentos")
     End Sub
 
     Private Async Sub btnLeerBalanza_Click(sender As Object, e As EventArgs) Handles btnLeerBalanza.Click
-        ' The visible bar is the busy mark: a click is ignored while another operation runs.
-        If ProgressBarX1.Visible = True Then Exit Sub
+        ' The bar's flag is the busy mark, set at once: a click is ignored while another operation runs.
+        If barra.Activa Then Exit Sub
         barra.Activar(True)
         MostrarReporte("DEPARTAMENTOS", ip, Await LeerDepartamentosBalanzaAsync())
         barra.Activar(False)
     End Sub
 
     Private Async Sub btnCargar_Click(sender As Object, e As EventArgs) Handles btnCargar.Click
-        If ProgressBarX1.Visible = True Then Exit Sub
+        If barra.Activa Then Exit Sub
         barra.Activar(True)
         MostrarResultado(Await EnviarDepartamentosAsync(), "Envio exitoso")
         barra.Activar(False)
     End Sub
 
     Private Async Sub btnLimpiar_Click(sender As Object, e As EventArgs) Handles btnLimpiar.Click
-        If ProgressBarX1.Visible = True Then Exit Sub
+        If barra.Activa Then Exit Sub
         barra.Activar(True)
         MostrarResultado(Await LimpiarDepartamentosBalanzaAsync(), "Eliminado exitoso")
         barra.Activar(False)

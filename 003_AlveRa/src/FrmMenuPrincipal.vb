@@ -31,16 +31,17 @@ Public Class FrmMenuPrincipal
                                                ActualizarProgressBar()
                                            End Sub, cancellationToken)
     ''' <summary>
-    ''' Checks the database every 5 seconds. The check is posted with BeginInvoke, so it runs on the UI
-    ''' thread from the first pass (under Mono, Invoke runs it on this task's thread while the form's
-    ''' handle is still being created). Errors, such as posting to a closed form, are swallowed and the
-    ''' loop tries again.
+    ''' Checks the database every 5 seconds. The check runs on this task's thread, so a server that is
+    ''' slow to answer never holds the window; only its result is posted to the UI thread with
+    ''' BeginInvoke (under Mono, Invoke runs it on this task's thread while the form's handle is still
+    ''' being created). Errors, such as posting to a closed form, are swallowed and the loop tries again.
     ''' </summary>
     Public TaskActualizarEstadoConexion As New Task(Sub()
                                                         Do Until cancellationToken.IsCancellationRequested
                                                             Try
+                                                                Dim conexionOk = Utiles.ValidarConexion(My.Settings.CadenaConexion)
                                                                 Me.BeginInvoke(Sub()
-                                                                              ConexionBdOk = Utiles.ValidarConexion(My.Settings.CadenaConexion)
+                                                                              ConexionBdOk = conexionOk
                                                                           End Sub)
                                                             Catch ex As Exception
 
@@ -66,12 +67,14 @@ Public Class FrmMenuPrincipal
         Set(value As enumEstadoLectorVales)
             _estado = value
 
-            ' Activando locks configuration, adding, importing and the branch filter, because the
-            ' loop walks Balanzas and reads the filter on every pass. Exporting, mass PLU and the
-            ' SQL save stay available. Activado and Desactivando leave those buttons as they were.
+            ' Activando locks configuration, adding, importing, the branch filter and every scale's
+            ' card (edits and deletion), because the loop walks Balanzas and reads the filter on
+            ' every pass. Exporting, mass PLU and the SQL save stay available. Activado and
+            ' Desactivando leave those buttons as they were.
             Select Case value
                 Case enumEstadoLectorVales.Activando
                     btnActivarLectorVales.Enabled = False
+                    Balanzas.ForEach(Sub(x) x.HabilitarTodo(False))
                     lblLectorVales.Text = "Lector vales: Activandose"
 
                     btnConfiguracion.Enabled = False
@@ -260,8 +263,8 @@ Public Class FrmMenuPrincipal
         Me.BeginInvoke(MasterLog.MostrarEnRichTextBox, rtbNotificaciones, "- " & e.Mensaje)
     End Sub
     ''' <summary>
-    ''' Background loops are cancelled first. A running reader is only asked to stop, and the local
-    ''' save runs only when Estado is already Desactivado at this point.
+    ''' Background loops are cancelled first. A running reader is only asked to stop; the local save
+    ''' runs either way, and a failed save is shown.
     ''' </summary>
     Private Sub FrmMenuPrincipal_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim error1 As String = ""
@@ -269,8 +272,8 @@ Public Class FrmMenuPrincipal
         If Estado = enumEstadoLectorVales.Activado Or Estado = enumEstadoLectorVales.Activando Then
             Estado = enumEstadoLectorVales.Desactivando
         End If
-        If Estado = enumEstadoLectorVales.Desactivado Then
-            Persistencia.GuardarBalanzas(Balanzas, error1)
+        If Estado = enumEstadoLectorVales.Desactivado Or Estado = enumEstadoLectorVales.Desactivando Then
+            If Not Persistencia.GuardarBalanzas(Balanzas, error1) Then MessageBox.Show(error1, "Error al guardar balanzas.", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
@@ -325,7 +328,7 @@ Public Class FrmMenuPrincipal
                 ' it once it sees Balanzas.Count change.
                 Balanzas.Add(balanzaIngresada)
                 Dim error2 As String = ""
-                Persistencia.GuardarBalanzas(Balanzas, error2)
+                If Not Persistencia.GuardarBalanzas(Balanzas, error2) Then MessageBox.Show(error2, "Error al guardar balanzas.", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al agregar balanza.", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -853,13 +856,15 @@ Public Class FrmMenuPrincipal
             Next
             If balanzasLeidas.Count < 1 Then Throw New Exception("Error. No se pudo leer archivo. Es probable que no contega datos.")
             ' Replaced only when the whole file parsed; any error leaves the current list
-            ' untouched. Counts and the branch combo follow through the monitor timer.
+            ' untouched. Counts follow through the monitor timer; the branch combo is reloaded below,
+            ' since the new list may hold other branches in the same number of scales.
             Balanzas = New List(Of ScaleControl)(balanzasLeidas)
         Catch ex As Exception
             error1 = "Error. No se pudo leer balanzas. " & ex.Message
         End Try
 
         If String.IsNullOrEmpty(error1) Then
+            CargarComboSucursales(Balanzas)
             BalanzaActualizarVista(flowPanelBalanzas, Balanzas, cmbBalanzasFiltroSucursales)
             BalanzaAsociarEventos(Balanzas)
         Else

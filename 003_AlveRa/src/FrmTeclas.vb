@@ -82,22 +82,22 @@ ORDER BY nrotec", txtFiltro.Text, dgvDetalle, lblInfo, "teclas")
     End Sub
 
     Private Async Sub btnLeerBalanza_Click(sender As Object, e As EventArgs) Handles btnLeerBalanza.Click
-        ' The visible bar is the busy mark: a click is ignored while another operation runs.
-        If ProgressBarX1.Visible = True Then Exit Sub
+        ' The bar's flag is the busy mark, set at once: a click is ignored while another operation runs.
+        If barra.Activa Then Exit Sub
         barra.Activar(True)
         MostrarReporte("TECLAS", ip, Await LeerTeclasBalanzaAsync())
         barra.Activar(False)
     End Sub
 
     Private Async Sub btnCargar_Click(sender As Object, e As EventArgs) Handles btnCargar.Click
-        If ProgressBarX1.Visible = True Then Exit Sub
+        If barra.Activa Then Exit Sub
         barra.Activar(True)
         MostrarResultado(Await EnviarTeclasAsync(), "Envio exitoso")
         barra.Activar(False)
     End Sub
 
     Private Async Sub btnLimpiar_Click(sender As Object, e As EventArgs) Handles btnLimpiar.Click
-        If ProgressBarX1.Visible = True Then Exit Sub
+        If barra.Activa Then Exit Sub
         barra.Activar(True)
         MostrarResultado(Await LimpiarTeclasBalanzaAsync(), "Eliminado exitoso")
         barra.Activar(False)

@@ -260,9 +260,9 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
     End Sub
 
     Private Async Sub btnLeerBalanza_Click(sender As Object, e As EventArgs) Handles btnLeerBalanza.Click
-        ' The visible bar serves as the busy mark: a click is ignored while another scale
-        ' operation is shown as running.
-        If ProgressBarX1.Visible = True Then Exit Sub
+        ' showProgressBar, set at once by ActivateProgressBar, is the busy mark: a click is ignored
+        ' while another scale operation runs (the bar itself shows up to a second later).
+        If showProgressBar Then Exit Sub
         ActivateProgressBar(True)
 
         ' DIGI_SM_120 and DIGI_SM_60 are reached through CSV files over FTP with the stored credentials; other
@@ -290,7 +290,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
     End Sub
 
     Private Async Sub btnLimpiar_Click(sender As Object, e As EventArgs) Handles btnLimpiar.Click
-        If ProgressBarX1.Visible = True Then Exit Sub
+        If showProgressBar Then Exit Sub
         ActivateProgressBar(True)
 
         If EsCsv(modelScale) Then
@@ -312,7 +312,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
 
     End Sub
     Private Async Sub btnCargar_Click(sender As Object, e As EventArgs) Handles btnCargar.Click
-        If ProgressBarX1.Visible = True Then Exit Sub
+        If showProgressBar Then Exit Sub
         ActivateProgressBar(True)
         If EsCsv(modelScale) Then
             ' Only the CSV models need a password. The bar is switched off before returning, or the

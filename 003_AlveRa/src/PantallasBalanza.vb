@@ -161,6 +161,15 @@ Public Class BarraProgreso
         mostrar = activar
     End Sub
 
+    ''' <summary>
+    ''' True from Activar(True) on; the bar itself shows up to a second later.
+    ''' </summary>
+    Public ReadOnly Property Activa As Boolean
+        Get
+            Return mostrar
+        End Get
+    End Property
+
     Public Sub Detener()
         cancelacion.Cancel()
     End Sub

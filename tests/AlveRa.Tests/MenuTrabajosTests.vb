@@ -110,10 +110,23 @@ Public Class MenuTrabajosTests
             Assert.Contains("- Se agregó exitosamente la balanza '127.0.0.66'.", menu.rtbNotificaciones.Text)
             menu.Close()
         End Using
-        Using menu = NuevoMenu(SinServidor)
-            Assert.True(EsperarQue(Function() menu.lblConexion.Text = "Conexión: Error", 15), menu.lblConexion.Text)
+        ' A server that takes the connection and never answers (no pool, so every check tries it): each
+        ' check waits out its 4 s away from the window, which keeps answering meanwhile.
+        Dim mudo As New Net.Sockets.TcpListener(IPAddress.Loopback, 0)
+        mudo.Start()
+        Using menu = NuevoMenu($"Data Source=127.0.0.1,{CType(mudo.LocalEndpoint, IPEndPoint).Port};Initial Catalog=ERP;User ID=sa;Password=alvera;Pooling=false;Connect Timeout=40")
+            Dim reloj = Stopwatch.StartNew, masLargo = TimeSpan.Zero
+            Do While reloj.Elapsed.TotalSeconds < 11
+                Dim paso = Stopwatch.StartNew
+                Application.DoEvents()
+                If paso.Elapsed > masLargo Then masLargo = paso.Elapsed
+                Threading.Thread.Sleep(10)
+            Loop
+            Assert.Equal("Conexión: Error", menu.lblConexion.Text)
+            Assert.True(masLargo.TotalSeconds < 1, $"La ventana no respondió durante {masLargo}.")
             menu.Close()
         End Using
+        mudo.Stop()
     End Sub
 
     ' Trabajo 4: exportar al .peldarex (nombre con los datos estáticos), importarlo con sus datos estáticos,

@@ -69,6 +69,40 @@ Public Class ScreensVendedoresTests
         Next
     End Sub
 
+    ' After a first read, two quick clicks on Leer read the scale once more, not twice: the second comes
+    ' before the bar shows, while the read runs. The seller screen and the screens of BarraProgreso
+    ' (departments) keep their own busy mark.
+    <Fact>
+    Public Sub Pantallas_DobleClicLeeUnaVez()
+        Dim vendedores = Abrir(Famadigi)
+        vendedores.ToolStripMenuItemMarcarTodo.PerformClick()
+        Ok(Enviar(vendedores, Famadigi), Famadigi)
+        Dim departamentos = Ayudante.Abrir(Function() New FrmDepartamentos(Conexion, Famadigi, New EvteTia.Department, New BraleNo.Department80, New BraleNo.Department60, ModeloDe(Famadigi), "user", "pass"))
+        departamentos.ToolStripMenuItemMarcarTodo.PerformClick()
+        Ok(Esperar(departamentos.EnviarDepartamentosAsync()), Famadigi)
+        For Each form As Form In {vendedores, departamentos}
+            form.Show()
+            ' Every report or message that a read shows is counted, then closed.
+            Dim mostrados As New HashSet(Of Form)
+            Dim observador As New Timer With {.Interval = 100}
+            AddHandler observador.Tick, Sub()
+                                            For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso (TypeOf x Is FrmVisorTexto OrElse x.Modal)).ToList
+                                                If mostrados.Add(f) Then f.Close()
+                                            Next
+                                        End Sub
+            observador.Start()
+            Dim leer = Todos(form).OfType(Of Button).Single(Function(b) b.Name = "btnLeerBalanza")
+            leer.PerformClick()
+            Assert.True(EsperarQue(Function() mostrados.Count = 1 AndAlso Not Todos(form).OfType(Of ProgressBar).Single.Visible, 20), form.Name)
+            leer.PerformClick() : leer.PerformClick()
+            Assert.True(EsperarQue(Function() mostrados.Count = 2, 20), form.Name)
+            Assert.False(EsperarQue(Function() mostrados.Count > 2, 5), form.Name)
+            observador.Stop()
+            Assert.All(mostrados, Sub(f) Assert.IsType(Of FrmVisorTexto)(f))
+            form.Close()
+        Next
+    End Sub
+
     ' Nothing ticked and a code out of range send nothing; a scale that does not answer is reported.
     <Fact>
     Public Sub Vendedores_Errores()

@@ -79,8 +79,11 @@ Public NotInheritable Class ValesAyudante
         End SyncLock
     End Sub
 
-    ''' <summary>Stops the reader by a second click, or by closing the window, and waits until it is off.</summary>
-    Public Shared Sub Detener(menu As FrmMenuPrincipal, cerrando As Boolean)
+    ''' <summary>
+    ''' Stops the reader by a second click, or by closing the window, and waits until it is off; returns the
+    ''' scales that closing saved.
+    ''' </summary>
+    Public Shared Function Detener(menu As FrmMenuPrincipal, cerrando As Boolean) As String
         If cerrando Then
             menu.Close()
             Xunit.Assert.Equal(FrmMenuPrincipal.enumEstadoLectorVales.Desactivando, menu.Estado)
@@ -90,8 +93,10 @@ Public NotInheritable Class ValesAyudante
         Xunit.Assert.True(EsperarQue(Function() menu.Estado = FrmMenuPrincipal.enumEstadoLectorVales.Desactivado, 90), "El lector no se detuvo a tiempo.")
         If Not cerrando Then menu.Close()
         ' Closing saved the settings: later tests must not find the reader starting by itself.
+        Dim guardadas = AlveRa.My.MySettings.Default.BalanzasSerializadas
         AlveRa.My.MySettings.Default.InicioAutomatico = False
         AlveRa.My.MySettings.Default.BalanzasSerializadas = ""
         AlveRa.My.MySettings.Default.Save()
-    End Sub
+        Return guardadas
+    End Function
 End Class

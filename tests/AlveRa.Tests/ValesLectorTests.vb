@@ -53,7 +53,8 @@ Public Class ValesLectorTests
     End Sub
 
     ' A scale that does not answer is marked failed with the reader's error; with the database out of
-    ' reach the voucher's note fails, so the voucher stays on its scale. Closing the window stops it.
+    ' reach the voucher's note fails, so the voucher stays on its scale. While it reads, the cards can't
+    ' be edited or deleted. Closing the window stops it, and saves the list all the same.
     <Fact>
     Public Sub Vales_Lector_Errores()
         Dim f81 = E.Bloque(13, 1, 101, 1500) & "E2"
@@ -62,7 +63,9 @@ Public Class ValesLectorTests
 
         Dim corrida = E.Lector(SinServidor, balanzas, Function(log) log.Contains("Error lectura vales balanza (127.0.0.32)."))
         Dim menu = corrida.Item1
-        E.Detener(menu, True)
+        Assert.False(Estado(menu, "127.0.0.32").btnEliminar.Enabled Or Estado(menu, "127.0.0.32").lblIp.Enabled)
+        Ajustes.BalanzasSerializadas = ""
+        Assert.Contains("Ip=127.0.0.32;", E.Detener(menu, True))
 
         Assert.Contains("Error, al crear Nota de Pedido de la balanza 127.0.0.30.", corrida.Item2)
         Assert.False(Estado(menu, "127.0.0.30").Ok)

@@ -12,7 +12,7 @@ namespace PelriRia
 
             try
             {
-                int ipLastRange = Utils.GetTwsPort(ip);
+                int ipLastRange = Utils.GetIpLastRange(ip);
                 int tableCode = 0;
 
                 if (voucherPart.Equals(EnumVoucherPart.VoucherDetail)) tableCode = 51;
@@ -42,7 +42,7 @@ namespace PelriRia
                 // any padding.
                 if (voucherNumber > 99999999) throw new Exception($"Error. Número de voucher demasiado grande. {voucherNumber}");
 
-                int ipLastRange = Utils.GetTwsPort(ip);
+                int ipLastRange = Utils.GetIpLastRange(ip);
                 int tableCode = 0;
                 string doc = "";
 
@@ -84,7 +84,7 @@ namespace PelriRia
 
             try
             {
-                int ipLastRange = Utils.GetTwsPort(ip);
+                int ipLastRange = Utils.GetIpLastRange(ip);
                 int tableCode = 0;
 
                 if (voucherPart.Equals(EnumVoucherPart.VoucherDetail)) tableCode = 51;

@@ -63,7 +63,7 @@ namespace PelriRia
                 // Cleared again so the detail step is judged only by its own output.
                 File.Delete(resultFilePath);
 
-                //Delete datail
+                //Delete detail
                 var deleteDetailResult = voucherNumber > 0 ?
                                          await cmd.SendCommandWithHiddenProcess(
                                                    TwsCommands.DeleteVoucher(ip, ObriTor.EnumVoucherPart.VoucherDetail, voucherNumber, voucherLine),
@@ -89,7 +89,7 @@ namespace PelriRia
                 result.Item2 = ex.Message;
             }
 
-            return await Task.FromResult(result);
+            return result;
         }
     }
 }

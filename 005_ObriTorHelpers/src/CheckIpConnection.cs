@@ -37,7 +37,7 @@ namespace ObriTor.Helpers
                 {
                     PingReply reply = pinger.Send(ipAddress, 2000);
 
-                    if ((reply.Status).Equals(IPStatus.Success))
+                    if (reply.Status.Equals(IPStatus.Success))
                     {
                         isOk = true;
                         break;

@@ -52,7 +52,7 @@ namespace ObriTor.Helpers
             });
 
             mainProcess.Start();
-            await Task.WhenAll(mainProcess);
+            await mainProcess;
 
             return result;
         }

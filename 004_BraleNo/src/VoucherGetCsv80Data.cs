@@ -49,23 +49,23 @@ namespace BraleNo
                 var cmd = new Cmd();
 
                 //Inicio del proceso de lectura de encabezado vales code 80................
-                var mainProcessEncResult1 = await cmd.SendCommandCsv(CsvCommands.VouchersEncGetCsv80(), workingDirectory, timeout, ip.ToString(), userFtp, passFtp, "CMD.EXE");
+                var mainProcessEncResult = await cmd.SendCommandCsv(CsvCommands.VouchersEncGetCsv80(), workingDirectory, timeout, ip.ToString(), userFtp, passFtp, "CMD.EXE");
 
                 //Inicio del proceso de lectura de detalles vales code 80................
-                var mainProcessDetResult1 = await cmd.SendCommandCsv(CsvCommands.VouchersDetGetCsv80(), workingDirectory, timeout, ip.ToString(), userFtp, passFtp, "CMD.EXE");
+                var mainProcessDetResult = await cmd.SendCommandCsv(CsvCommands.VouchersDetGetCsv80(), workingDirectory, timeout, ip.ToString(), userFtp, passFtp, "CMD.EXE");
 
 
                 // Both commands run before either result is checked, so a header timeout is still
                 // reported after the detail download has been attempted.
-                if (!mainProcessEncResult1.Item1)
+                if (!mainProcessEncResult.Item1)
                     throw new Exception(string.Format("Error. El proceso de lectura de encabezado vales " +
                                                        "fue cancelado por tardar más de {0} segundos.",
-                                                       timeout / 1000) + mainProcessEncResult1.Item2);
+                                                       timeout / 1000) + mainProcessEncResult.Item2);
 
-                if (!mainProcessDetResult1.Item1)
+                if (!mainProcessDetResult.Item1)
                     throw new Exception(string.Format("Error. El proceso de lectura de detalles vales " +
                                                       "encabezado fue cancelado por tardar más de {0} segundos.",
-                                                       timeout / 1000) + mainProcessDetResult1.Item2);
+                                                       timeout / 1000) + mainProcessDetResult.Item2);
                 
                 // A command can finish in time yet leave no file, which is treated as no answer
                 // from the scale.

@@ -38,11 +38,11 @@ namespace EvteTia
 
                 //Run digicom process
                 Cmd cmd = new Cmd();
-                var mainProcessResult1 = await cmd.SendCommandWithHiddenProcess(DigicomCommands.DepartmentsClearF32Commnad(ip), workingDirectory, timeout);
+                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.DepartmentsClearF32Commnad(ip), workingDirectory, timeout);
                 // Any failure of the process is reported with the timeout text, and the process
                 // error text is added after it.
-                if (!mainProcessResult1.isSuccess)
-                    throw new Exception($"Error. El proceso de eliminado de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.errorMsg);
+                if (!mainProcessResult.isSuccess)
+                    throw new Exception($"Error. El proceso de eliminado de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // Without a result file the clear counts as failed, even if the process finished.
                 if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
                     throw new Exception("Error. El proceso de eliminado de departamentos no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");

@@ -39,9 +39,9 @@ namespace EvteTia
 
                 //Run digicom process
                 Cmd cmd = new Cmd();
-                var mainProcessResult1 = await cmd.SendCommandWithHiddenProcess(DigicomCommands.DepartmentsGetF32Command(ip), workingDirectory, timeout);
-                if (!mainProcessResult1.isSuccess)
-                    throw new Exception($"Error. El proceso de lectura de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.errorMsg);
+                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.DepartmentsGetF32Command(ip), workingDirectory, timeout);
+                if (!mainProcessResult.isSuccess)
+                    throw new Exception($"Error. El proceso de lectura de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // The result file and the F32 file are both required. A reply from the scale with
                 // no data file is still an error.
                 if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))

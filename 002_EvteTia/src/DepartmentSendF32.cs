@@ -43,9 +43,9 @@ namespace EvteTia
 
                 //Run digicom process
                 Cmd cmd = new Cmd();
-                var mainProcessResult1 = await cmd.SendCommandWithHiddenProcess(DigicomCommands.DepartmentsSendF32Command(ip), workingDirectory, timeout);
-                if (!mainProcessResult1.isSuccess)
-                    throw new Exception($"Error. El proceso de envio de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.errorMsg);
+                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.DepartmentsSendF32Command(ip), workingDirectory, timeout);
+                if (!mainProcessResult.isSuccess)
+                    throw new Exception($"Error. El proceso de envio de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // The data file is left in place after the send; only the result file proves the
                 // scale answered.
                 if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))

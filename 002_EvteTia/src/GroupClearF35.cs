@@ -37,10 +37,10 @@ namespace EvteTia
 
                 //Run digicom process
                 Cmd cmd = new Cmd();
-                var mainProcessResult1 = await cmd.SendCommandWithHiddenProcess(DigicomCommands.GroupClearF35Commnad(ip), workingDirectory, timeout);
+                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.GroupClearF35Commnad(ip), workingDirectory, timeout);
                 // Any failure of the process is reported with the timeout wording.
-                if (!mainProcessResult1.isSuccess)
-                    throw new Exception($"Error. El proceso de eliminado de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.errorMsg);
+                if (!mainProcessResult.isSuccess)
+                    throw new Exception($"Error. El proceso de eliminado de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // A missing result file means the scale did not answer, and the call fails.
                 if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
                     throw new Exception("Error. El proceso de eliminado de grupos no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");

@@ -39,9 +39,9 @@ namespace EvteTia
 
                 //Run digicom process
                 Cmd cmd = new Cmd();
-                var mainProcessResult1 = await cmd.SendCommandWithHiddenProcess(DigicomCommands.GroupGetF35Command(ip), workingDirectory, timeout);
-                if (!mainProcessResult1.isSuccess)
-                    throw new Exception($"Error. El proceso de lectura de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult1.errorMsg);
+                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.GroupGetF35Command(ip), workingDirectory, timeout);
+                if (!mainProcessResult.isSuccess)
+                    throw new Exception($"Error. El proceso de lectura de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // Both the result file and the data file must exist; a reply without data is an
                 // error.
                 if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))

@@ -58,7 +58,7 @@ namespace EvteTia
             {
                 result.error = ex.Message;
             }
-            return await Task.FromResult(result);
+            return result;
         }
 
     }

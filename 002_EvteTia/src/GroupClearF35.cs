@@ -51,7 +51,7 @@ namespace EvteTia
             {
                 result.error = ex.Message;
             }
-            return await Task.FromResult(result);
+            return result;
         }
 
     }

@@ -91,7 +91,7 @@ namespace EvteTia
             }
             // All failures are returned as a message instead of thrown; callers must check the
             // string.
-            return await Task.FromResult((result, errMsg));
+            return (result, errMsg);
         }
 
 

@@ -68,7 +68,7 @@ namespace EvteTia
                 errMsg = e.Message;
             }
             // Returns true only when the command finished in time and wrote a result file ending in ":0".
-            return await Task.FromResult((result, errMsg));
+            return (result, errMsg);
         }
 
 

@@ -86,7 +86,7 @@ namespace EvteTia
                 errMsg = e.Message;
             }
             // On error the returned object still exists but its Data is null.
-            return await Task.FromResult((result, errMsg));
+            return (result, errMsg);
         }
 
 

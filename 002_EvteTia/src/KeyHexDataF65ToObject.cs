@@ -28,7 +28,7 @@ namespace EvteTia
 
 
             if (errMsg.Length > 0)
-                return await Task.FromResult((result, errMsg));
+                return (result, errMsg);
 
 
             // ------------- START Decode Section ---------------------------
@@ -71,7 +71,7 @@ namespace EvteTia
             });
             // ------------- END Decode Section ---------------------------
 
-            return await Task.FromResult((result, errMsg));
+            return (result, errMsg);
         }
     }
 }

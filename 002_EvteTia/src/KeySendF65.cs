@@ -84,7 +84,7 @@ namespace EvteTia
             {
                 errMsg = e.Message;
             }
-            return await Task.FromResult((result, errMsg));
+            return (result, errMsg);
         }
 
 

@@ -104,7 +104,7 @@ namespace EvteTia
             {
                 errMsg = "Error. " + e.Message;
             }
-            return await Task.FromResult((result, errMsg));
+            return (result, errMsg);
         }
 
 

@@ -56,7 +56,7 @@ namespace EvteTia
                 result.ErrorMessage = error.Message;
             }
 
-            return await Task.FromResult(result);
+            return result;
         }
     }
 }

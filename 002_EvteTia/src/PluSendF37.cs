@@ -81,7 +81,7 @@ namespace EvteTia
 
 			// Failures never escape as exceptions; they come back as success false plus the
 			// message.
-			return await Task.FromResult(result);
+			return result;
 		}
 	}
 }

@@ -70,7 +70,7 @@ namespace EvteTia
 				result.errorMessage = ex.Message;
 			}
 
-			return await Task.FromResult(result);
+			return result;
 		}
 	}
 }

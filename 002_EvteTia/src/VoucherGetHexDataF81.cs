@@ -73,7 +73,7 @@ namespace EvteTia
 				result.errorMessage = ex.Message;
 			}
 
-			return await Task.FromResult<(VoucherF81HexData Root, string errorMessage)>(result);
+			return result;
 		}
 	}
 }

@@ -30,7 +30,7 @@ namespace EvteTia
                 string workingDirectory = Path.Combine(AppDomain.CurrentDomain.BaseDirectory,"SendDepartment" ,ip.ToString());
                 string famadigiNewPath = Path.Combine(workingDirectory, "Famadigi.fm");
                 string resultFilePath = Path.Combine(workingDirectory, "result");
-                string F32FilePath = Path.Combine(workingDirectory, $"SM{ip.ToString()}F32.DAT");
+                string F32FilePath = Path.Combine(workingDirectory, $"SM{ip}F32.DAT");
                 Directory.CreateDirectory(workingDirectory);
                 if (!File.Exists(famadigiNewPath))
                     File.Copy(FamadigiExecutableSource, famadigiNewPath);

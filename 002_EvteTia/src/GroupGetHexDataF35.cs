@@ -28,7 +28,7 @@ namespace EvteTia
                 string workingDirectory = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "GroupGet",ip.ToString());
                 string famadigiNewPath = Path.Combine(workingDirectory, "Famadigi.fm");
                 string resultFilePath = Path.Combine(workingDirectory, "result");
-                string F35FilePath = Path.Combine(workingDirectory, $"SM{ip.ToString()}F35.DAT");
+                string F35FilePath = Path.Combine(workingDirectory, $"SM{ip}F35.DAT");
                 Directory.CreateDirectory(workingDirectory);
                 // The existing tool copy is kept; only a missing one is copied.
                 if (!File.Exists(famadigiNewPath))

@@ -1,4 +1,5 @@
 using EvteTia.System1;
+using ObriTor.Helpers;
 using System;
 using System.Collections.Generic;
 using System.Net;
@@ -73,12 +74,12 @@ namespace EvteTia
                 descriptionDecode = descriptionDecode.Substring(0, 18);
             descriptionDecode = descriptionDecode.Trim().ToUpper().PadRight(18, ' ');
             this.descriptionDecode = descriptionDecode;
-            this.descriptionAsciiEncode = ObriTor.Helpers.HexConverter.EncodeAsciiToHexStringLine(this.descriptionDecode);
+            this.descriptionAsciiEncode = HexConverter.EncodeAsciiToHexStringLine(this.descriptionDecode);
             // The length counts bytes in the record: 8+4 header chars are 6 bytes, and the 18-char
             // description is 36 hex chars, 18 bytes. (12+36)/2 = 24, sent as "0018" if IntGetHex
             // gives plain hex.
             int len = (12 + descriptionAsciiEncode.Length) / 2;
-            this.length = ObriTor.Helpers.HexConverter.IntGetHex(len, 4).PadLeft(4, '0');
+            this.length = HexConverter.IntGetHex(len, 4).PadLeft(4, '0');
 
         }
     }

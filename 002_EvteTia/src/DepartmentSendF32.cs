@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Net;
@@ -12,7 +13,7 @@ namespace EvteTia
         /// <summary>
         /// Writes every department to one F32 file ending in "E2", then has the tool send it.
         /// </summary>
-        internal static async Task<(bool isSuccess, string error)> SendAsync(IPAddress ip, System.Collections.Generic.List<DepartmentSendDataParameter> departmentData, int timeout = 10000)
+        internal static async Task<(bool isSuccess, string error)> SendAsync(IPAddress ip, List<DepartmentSendDataParameter> departmentData, int timeout = 10000)
         {
             (bool isSuccess, string error) result = (false, "");
             try

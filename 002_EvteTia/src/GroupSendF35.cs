@@ -1,6 +1,7 @@
 using ObriTor.Helpers;
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using System.Net;
 using System.Threading.Tasks;
@@ -29,30 +30,30 @@ namespace EvteTia
                     throw new Exception(errorCheckIpConnection);
 
                 // Check Famadigi.exe ------------------------------------------------------------------------
-                var FamadigiExecutableSource = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Famadigi.fm");
-                if (!System.IO.File.Exists(FamadigiExecutableSource))
+                var FamadigiExecutableSource = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Famadigi.fm");
+                if (!File.Exists(FamadigiExecutableSource))
                     throw new Exception($"Error. No se pudo encontrar el siguiente archivo: {FamadigiExecutableSource}");
 
                 // Each scale gets its own folder under "GroupSend", so sends to different scales
                 // do not share files.
-                var workingDirectory = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "GroupSend", ip.ToString());
-                var famadigiNewPath = System.IO.Path.Combine(workingDirectory, "Famadigi.fm");
+                var workingDirectory = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "GroupSend", ip.ToString());
+                var famadigiNewPath = Path.Combine(workingDirectory, "Famadigi.fm");
 
-                var resultFilePath = System.IO.Path.Combine(workingDirectory, "result");
+                var resultFilePath = Path.Combine(workingDirectory, "result");
 
-                var F35FilePath = System.IO.Path.Combine(workingDirectory, $"SM{ip}F35.DAT");
+                var F35FilePath = Path.Combine(workingDirectory, $"SM{ip}F35.DAT");
 
-                System.IO.Directory.CreateDirectory(workingDirectory);
+                Directory.CreateDirectory(workingDirectory);
 
                 // The tool is copied next to the data file because the command runs with this
                 // folder as working directory.
-                if (!System.IO.File.Exists(famadigiNewPath))
-                    System.IO.File.Copy(FamadigiExecutableSource, famadigiNewPath);
+                if (!File.Exists(famadigiNewPath))
+                    File.Copy(FamadigiExecutableSource, famadigiNewPath);
 
                 // Stale data and result files are removed first; otherwise a result left from an
                 // earlier run would pass the check below.
-                System.IO.File.Delete(F35FilePath);
-                System.IO.File.Delete(resultFilePath);
+                File.Delete(F35FilePath);
+                File.Delete(resultFilePath);
 
 
                 // ||||||||||||||||||  PROCESS SECTION START |||||||||||||||||||||||
@@ -62,7 +63,7 @@ namespace EvteTia
 
 
                 // Create .F35 file with the group data definition
-                System.IO.File.WriteAllText(F35FilePath, formattedData);
+                File.WriteAllText(F35FilePath, formattedData);
 
                 //---------------------------------------- Send Command
                 var cmd = new Cmd();
@@ -77,7 +78,7 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de envio de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.Item2);
 
                 // Check result   
-                if (!System.IO.File.Exists(resultFilePath) || !System.IO.File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
+                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
                     throw new Exception($"Error en el proceso de envio de grupos. Revisar conexión e intentar de nuevo.");
 
 

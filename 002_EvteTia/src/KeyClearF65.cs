@@ -22,23 +22,23 @@ namespace EvteTia
                     throw new Exception(errorCheckIpConnection);
 
                 // Check Famadigi.exe ------------------------------------------------------------------------
-                var FamadigiExecutableSource = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Famadigi.fm");
-                if (!System.IO.File.Exists(FamadigiExecutableSource))
+                var FamadigiExecutableSource = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Famadigi.fm");
+                if (!File.Exists(FamadigiExecutableSource))
                     throw new Exception($"Error. No se pudo encontrar el siguiente archivo: {FamadigiExecutableSource}");
 
-                var workingDirectory = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "KeyClear", ip.ToString());
-                var famadigiNewPath = System.IO.Path.Combine(workingDirectory, "Famadigi.fm");
+                var workingDirectory = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "KeyClear", ip.ToString());
+                var famadigiNewPath = Path.Combine(workingDirectory, "Famadigi.fm");
 
-                var resultFilePath = System.IO.Path.Combine(workingDirectory, "result");
+                var resultFilePath = Path.Combine(workingDirectory, "result");
 
-                System.IO.Directory.CreateDirectory(workingDirectory);
+                Directory.CreateDirectory(workingDirectory);
 
-                if (!System.IO.File.Exists(famadigiNewPath))
-                    System.IO.File.Copy(FamadigiExecutableSource, famadigiNewPath);
+                if (!File.Exists(famadigiNewPath))
+                    File.Copy(FamadigiExecutableSource, famadigiNewPath);
 
                 // Removing the old result file makes its presence after the run depend on this run
                 // only.
-                System.IO.File.Delete(resultFilePath);
+                File.Delete(resultFilePath);
 
 
                 // ||||||||||||||||||  PROCESS SECTION START |||||||||||||||||||||||
@@ -56,7 +56,7 @@ namespace EvteTia
 
 
                 // Check result
-                if (!System.IO.File.Exists(resultFilePath) || !System.IO.File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
+                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
                     throw new Exception($"Error. El proceso de eliminado de teclas no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
 

@@ -1,5 +1,6 @@
 using ObriTor.Helpers;
 using System;
+using System.IO;
 using System.Net;
 using System.Threading.Tasks;
 
@@ -29,26 +30,26 @@ namespace EvteTia
                     throw new Exception(errorCheckIpConnection);
 
                 // Check Famadigi.exe ------------------------------------------------------------------------
-                var FamadigiExecutableSource = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Famadigi.fm");
-                if (!System.IO.File.Exists(FamadigiExecutableSource))
+                var FamadigiExecutableSource = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Famadigi.fm");
+                if (!File.Exists(FamadigiExecutableSource))
                     throw new Exception($"Error. No se pudo encontrar el siguiente archivo: {FamadigiExecutableSource}");
 
-                var workingDirectory = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "KeyGet", ip.ToString());
-                var famadigiNewPath = System.IO.Path.Combine(workingDirectory, "Famadigi.fm");
+                var workingDirectory = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "KeyGet", ip.ToString());
+                var famadigiNewPath = Path.Combine(workingDirectory, "Famadigi.fm");
 
-                var resultFilePath = System.IO.Path.Combine(workingDirectory, "result");
+                var resultFilePath = Path.Combine(workingDirectory, "result");
 
-                var F65FilePath = System.IO.Path.Combine(workingDirectory, $"SM{ip}F65.DAT");
+                var F65FilePath = Path.Combine(workingDirectory, $"SM{ip}F65.DAT");
 
-                System.IO.Directory.CreateDirectory(workingDirectory);
+                Directory.CreateDirectory(workingDirectory);
 
-                if (!System.IO.File.Exists(famadigiNewPath))
-                    System.IO.File.Copy(FamadigiExecutableSource, famadigiNewPath);
+                if (!File.Exists(famadigiNewPath))
+                    File.Copy(FamadigiExecutableSource, famadigiNewPath);
 
-                System.IO.File.Delete(resultFilePath);
+                File.Delete(resultFilePath);
                 // Old F65 and result files are removed so that a file found afterwards was written
                 // by this read.
-                System.IO.File.Delete(F65FilePath);
+                File.Delete(F65FilePath);
 
 
                 // ||||||||||||||||||  PROCESS SECTION START |||||||||||||||||||||||
@@ -64,20 +65,20 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de lectura de teclas digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.Item2);
 
                 // Check result
-                if (!System.IO.File.Exists(resultFilePath) || !System.IO.File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
+                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
                     throw new Exception($"Error. El proceso de lectura de teclas no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
 
                 // A result file can exist without the data file, so the F65 file is checked on its
                 // own.
-                if (!System.IO.File.Exists(F65FilePath))
+                if (!File.Exists(F65FilePath))
                     throw new Exception($"Digicom no creó el archivo F65 correspondiente a la lectura de teclas.");
 
                 // Read and parse file
-                result.Data= System.IO.File.ReadAllText(F65FilePath);
+                result.Data= File.ReadAllText(F65FilePath);
 
                 // Delete temp file
-                System.IO.File.Delete(F65FilePath);
+                File.Delete(F65FilePath);
 
 
             }

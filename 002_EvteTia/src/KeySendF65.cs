@@ -29,25 +29,25 @@ namespace EvteTia
                     throw new Exception(errorCheckIpConnection);
 
                 // Check Famadigi.exe ------------------------------------------------------------------------
-                var FamadigiExecutableSource = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Famadigi.fm");
-                if (!System.IO.File.Exists(FamadigiExecutableSource))
+                var FamadigiExecutableSource = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Famadigi.fm");
+                if (!File.Exists(FamadigiExecutableSource))
                     throw new Exception($"Error. No se pudo encontrar el siguiente archivo: {FamadigiExecutableSource}");
 
-                var workingDirectory = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "KeySend", ip.ToString());
-                var famadigiNewPath = System.IO.Path.Combine(workingDirectory, "Famadigi.fm");
+                var workingDirectory = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "KeySend", ip.ToString());
+                var famadigiNewPath = Path.Combine(workingDirectory, "Famadigi.fm");
 
-                var resultFilePath = System.IO.Path.Combine(workingDirectory, "result");
+                var resultFilePath = Path.Combine(workingDirectory, "result");
   
-                var F65FilePath = System.IO.Path.Combine(workingDirectory, $"SM{ip}F65.DAT");
+                var F65FilePath = Path.Combine(workingDirectory, $"SM{ip}F65.DAT");
 
-                System.IO.Directory.CreateDirectory(workingDirectory);
+                Directory.CreateDirectory(workingDirectory);
 
-                if (!System.IO.File.Exists(famadigiNewPath))
-                    System.IO.File.Copy(FamadigiExecutableSource, famadigiNewPath);
+                if (!File.Exists(famadigiNewPath))
+                    File.Copy(FamadigiExecutableSource, famadigiNewPath);
 
                 // Old data and result files are deleted so the checks below reflect this run only.
-                System.IO.File.Delete(F65FilePath);
-                System.IO.File.Delete(resultFilePath);
+                File.Delete(F65FilePath);
+                File.Delete(resultFilePath);
 
 
                 // ||||||||||||||||||  PROCESS SECTION START |||||||||||||||||||||||
@@ -72,7 +72,7 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de asignación de teclas digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.Item2);
 
                 // Check result       
-                if (!System.IO.File.Exists(resultFilePath) || !System.IO.File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
+                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
                     throw new Exception($"Error en el proceso de asignacion envios teclas. Revisar conexión e intentar de nuevo.");
 
 

@@ -1,6 +1,7 @@
 using ObriTor;
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.IO;
 using System.Threading.Tasks;
 using ObriTor.Helpers;
@@ -121,7 +122,7 @@ namespace EvteTia
                 var scaleHostStr = F79DataInHex.Substring(6, 2);
                 // The host number is the one byte at characters 6–7, parsed as hex, e.g. "0A"
                 // gives "10".
-                var scaleHost = int.Parse(scaleHostStr, System.Globalization.NumberStyles.HexNumber);
+                var scaleHost = int.Parse(scaleHostStr, NumberStyles.HexNumber);
                 result.Add("HostNumberOfScale", scaleHost.ToString());
 
 

@@ -1,5 +1,6 @@
 using System;
 using System.IO;
+using System.Net;
 using System.Threading.Tasks;
 using ObriTor.Helpers;
 
@@ -10,7 +11,7 @@ namespace EvteTia
 	/// </summary>
 	internal static class VoucherClearF81
 	{
-		internal static async Task<(bool success, string errorMessage)> ClearAsync(System.Net.IPAddress ip, int timeout = 10000)
+		internal static async Task<(bool success, string errorMessage)> ClearAsync(IPAddress ip, int timeout = 10000)
 		{
 			var result = (success: false, errorMessage: "");
 

@@ -41,10 +41,10 @@ namespace EvteTia.System1
                 newVal.Eliminado = ConstsVoucher.Item_Deleted.Contains(item.Eliminado);
 
                 // Amounts are hex-decoded here, unlike the decimal parsing in VoucherPresenter1.
-                newVal.Cantidad = ObriTor.Helpers.HexConverter.DecodeNumber(item.Cantidad);
-                newVal.Peso = ObriTor.Helpers.HexConverter.DecodeNumber(item.Peso);
-                newVal.PrecioPorKilo = ObriTor.Helpers.HexConverter.DecodeNumber(item.PrecioPorKilo);
-                newVal.PrecioVenta = ObriTor.Helpers.HexConverter.DecodeNumber(item.PrecioVenta);
+                newVal.Cantidad = HexConverter.DecodeNumber(item.Cantidad);
+                newVal.Peso = HexConverter.DecodeNumber(item.Peso);
+                newVal.PrecioPorKilo = HexConverter.DecodeNumber(item.PrecioPorKilo);
+                newVal.PrecioVenta = HexConverter.DecodeNumber(item.PrecioVenta);
 
                 dataObject.Details.Add(newVal);
             }

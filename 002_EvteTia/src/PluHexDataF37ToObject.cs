@@ -61,12 +61,12 @@ namespace EvteTia
 
                         IPluRawData iPlu;
 
-                        if (status_1_plu.Equals(("9401").ToUpper())) iPlu = new PluRawData_WeighableWithExpiration();
-                        else if (status_1_plu.Equals(("9001").ToUpper())) iPlu = new PluRawData_WeighableWithoutExpiration();
-                        else if (status_1_plu.Equals(("9501").ToUpper())) iPlu = new PluRawData_UnweighableWithExpiration();
-                        else if (status_1_plu.Equals(("9101").ToUpper())) iPlu = new PluRawData_UnweighableWithoutExpiration();
-                        else if (status_1_plu.Equals(("7400").ToUpper())) continue;
-                        else if (status_1_plu.Equals(("7500").ToUpper())) continue;
+                        if (status_1_plu.Equals(ConstPlu.Status_1_PLU_WeighableWithExpiration)) iPlu = new PluRawData_WeighableWithExpiration();
+                        else if (status_1_plu.Equals(ConstPlu.Status_1_PLU_WeighableWithoutExpiration)) iPlu = new PluRawData_WeighableWithoutExpiration();
+                        else if (status_1_plu.Equals(ConstPlu.Status_1_PLU_UnweighableWithExpiration)) iPlu = new PluRawData_UnweighableWithExpiration();
+                        else if (status_1_plu.Equals(ConstPlu.Status_1_PLU_UnweighableWithoutExpiration)) iPlu = new PluRawData_UnweighableWithoutExpiration();
+                        else if (status_1_plu.Equals(ConstPlu.Status_1_PLU_System7400)) continue;
+                        else if (status_1_plu.Equals(ConstPlu.Status_1_PLU_System7500)) continue;
                         else throw new Exception("Error al decodificar PLU. Se ha perdido la secuencia de datos.");
 
                         var result_I = iPlu.FillProperties(pluHex);

@@ -89,13 +89,13 @@ namespace EvteTia
 
                 Status_1_PLU = hexData.Substring(i, 4).ToUpper();
                 i = i + 4;
-                if (!(Status_1_PLU).Equals(("9501").ToUpper())) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tipo de PLU asignado incorrectamente Status_1_PLU: '{Status_1_PLU}'.");
+                if (!Status_1_PLU.Equals(ConstPlu.Status_1_PLU_UnweighableWithExpiration)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tipo de PLU asignado incorrectamente Status_1_PLU: '{Status_1_PLU}'.");
 
                 Status_2_PLU = hexData.Substring(i, 6).ToUpper();
                 i = i + 6;
                 // Second status must end in 01 for this type; the type without shelf life expects
                 // 00.
-                if (!Status_2_PLU.Equals(("9D2101").ToUpper())) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tipo de PLU asignado incorrectamente Status_2_PLU: '{Status_2_PLU}'.");
+                if (!Status_2_PLU.Equals(ConstPlu.Status_2_PLU_UnweighableWithExpiration)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tipo de PLU asignado incorrectamente Status_2_PLU: '{Status_2_PLU}'.");
 
 
                 Price = hexData.Substring(i, 8).ToUpper();
@@ -103,7 +103,7 @@ namespace EvteTia
 
                 LabelFormat = hexData.Substring(i, 2);
                 i = i + 2;
-                if (!LabelFormat.Equals("11")) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' formato de etiqueta debe ser '11', indica error de lectura LabelFormat: '{LabelFormat}'.");
+                if (!LabelFormat.Equals(ConstPlu.LabelFormat)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' formato de etiqueta debe ser '11', indica error de lectura LabelFormat: '{LabelFormat}'.");
 
                 CodeBarFormat = hexData.Substring(i, 2);
                 i = i + 2;
@@ -131,7 +131,7 @@ namespace EvteTia
 
                 FirstLine_FontSize = hexData.Substring(i, 2);
                 i = i + 2;
-                if (!FirstLine_FontSize.Equals("06")) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tamaño de fuente diferente de '06'. Tamaño de fuente: '{FirstLine_FontSize}'.");
+                if (!FirstLine_FontSize.Equals(ConstPlu.FontSize)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tamaño de fuente diferente de '06'. Tamaño de fuente: '{FirstLine_FontSize}'.");
 
 
                 FirstLine_Length = hexData.Substring(i, 2);
@@ -144,7 +144,7 @@ namespace EvteTia
                 i = i + (iFirstLine_Length * 2);
 
 
-                if (hexData.Substring(i, 2).Equals(("0D").ToUpper()))
+                if (hexData.Substring(i, 2).Equals(ConstPlu.SecondLineStartMark))
                 {
                     SecondLine_StartMark = hexData.Substring(i, 2);
                     i = i + 2;
@@ -152,7 +152,7 @@ namespace EvteTia
 
                     SecondLine_FontSize = hexData.Substring(i, 2);
                     i = i + 2;
-                    if (!SecondLine_FontSize.Equals("06")) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tamaño de fuente diferente de '06'. Tamaño de fuente segunda linea: '{SecondLine_FontSize}'.");
+                    if (!SecondLine_FontSize.Equals(ConstPlu.FontSize)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tamaño de fuente diferente de '06'. Tamaño de fuente segunda linea: '{SecondLine_FontSize}'.");
 
 
                     SecondLine_Length = hexData.Substring(i, 2);
@@ -175,11 +175,11 @@ namespace EvteTia
 
                 EndDescriptionMark = hexData.Substring(i, 2);
                 i = i + 2;
-                if (!EndDescriptionMark.Equals("0C")) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}'. Se perdió la secuencia de datos luego de leer la descripción.");
+                if (!EndDescriptionMark.Equals(ConstPlu.EndDescriptionMark)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}'. Se perdió la secuencia de datos luego de leer la descripción.");
 
                 EndPluMark = hexData.Substring(i, 2);
                 i = i + 2;
-                if (!EndPluMark.Equals("00")) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}'. Se perdió la secuencia de datos luego de leer la descripción.");
+                if (!EndPluMark.Equals(ConstPlu.EndPluMark)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}'. Se perdió la secuencia de datos luego de leer la descripción.");
 
 
                 #endregion

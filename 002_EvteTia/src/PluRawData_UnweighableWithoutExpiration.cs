@@ -97,11 +97,11 @@ namespace EvteTia
                 i = i + 4;
                 // Status bytes must match this class; a mismatch means the converter chose the
                 // wrong type or the data moved.
-                if (!(Status_1_PLU).Equals(("9101").ToUpper())) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tipo de PLU asignado incorrectamente Status_1_PLU: '{Status_1_PLU}'.");
+                if (!Status_1_PLU.Equals(ConstPlu.Status_1_PLU_UnweighableWithoutExpiration)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tipo de PLU asignado incorrectamente Status_1_PLU: '{Status_1_PLU}'.");
 
                 Status_2_PLU = hexData.Substring(i, 6).ToUpper();
                 i = i + 6;
-                if (!Status_2_PLU.Equals(("9D2100").ToUpper())) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tipo de PLU asignado incorrectamente Status_2_PLU: '{Status_2_PLU}'.");
+                if (!Status_2_PLU.Equals(ConstPlu.Status_2_PLU_UnweighableWithoutExpiration)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tipo de PLU asignado incorrectamente Status_2_PLU: '{Status_2_PLU}'.");
 
 
                 Price = hexData.Substring(i, 8).ToUpper();
@@ -109,7 +109,7 @@ namespace EvteTia
 
                 LabelFormat = hexData.Substring(i, 2);
                 i = i + 2;
-                if (!LabelFormat.Equals("11")) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' formato de etiqueta debe ser '11', indica error de lectura LabelFormat: '{LabelFormat}'.");
+                if (!LabelFormat.Equals(ConstPlu.LabelFormat)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' formato de etiqueta debe ser '11', indica error de lectura LabelFormat: '{LabelFormat}'.");
 
                 CodeBarFormat = hexData.Substring(i, 2);
                 i = i + 2;
@@ -134,7 +134,7 @@ namespace EvteTia
 
                 FirstLine_FontSize = hexData.Substring(i, 2);
                 i = i + 2;
-                if (!FirstLine_FontSize.Equals("06")) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tamaño de fuente diferente de '06'. Tamaño de fuente: '{FirstLine_FontSize}'.");
+                if (!FirstLine_FontSize.Equals(ConstPlu.FontSize)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tamaño de fuente diferente de '06'. Tamaño de fuente: '{FirstLine_FontSize}'.");
 
 
                 FirstLine_Length = hexData.Substring(i, 2);
@@ -150,7 +150,7 @@ namespace EvteTia
 
                 // A 0D byte here marks an optional second description line; without it the next
                 // byte must be the 0C end mark.
-                if (hexData.Substring(i, 2).Equals(("0D").ToUpper()))
+                if (hexData.Substring(i, 2).Equals(ConstPlu.SecondLineStartMark))
                 {
                     SecondLine_StartMark = hexData.Substring(i, 2);
                     i = i + 2;
@@ -158,7 +158,7 @@ namespace EvteTia
 
                     SecondLine_FontSize = hexData.Substring(i, 2);
                     i = i + 2;
-                    if (!SecondLine_FontSize.Equals("06")) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tamaño de fuente diferente de '06'. Tamaño de fuente segunda linea: '{SecondLine_FontSize}'.");
+                    if (!SecondLine_FontSize.Equals(ConstPlu.FontSize)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}' tamaño de fuente diferente de '06'. Tamaño de fuente segunda linea: '{SecondLine_FontSize}'.");
                   
 
                     SecondLine_Length = hexData.Substring(i, 2);
@@ -185,11 +185,11 @@ namespace EvteTia
                 i = i + 2;
                 // The 0C and 00 marks end the record; failing here means a description length
                 // moved the offset.
-                if (!EndDescriptionMark.Equals("0C")) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}'. Se perdió la secuencia de datos luego de leer la descripción.");
+                if (!EndDescriptionMark.Equals(ConstPlu.EndDescriptionMark)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}'. Se perdió la secuencia de datos luego de leer la descripción.");
 
                 EndPluMark = hexData.Substring(i, 2);
                 i = i + 2;
-                if (!EndPluMark.Equals("00")) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}'. Se perdió la secuencia de datos luego de leer la descripción.");
+                if (!EndPluMark.Equals(ConstPlu.EndPluMark)) throw new Exception($"Error, no es posible decodificar PLU '{NumberPlu}'. Se perdió la secuencia de datos luego de leer la descripción.");
 
 
                 #endregion

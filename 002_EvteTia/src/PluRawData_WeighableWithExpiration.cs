@@ -194,13 +194,13 @@ namespace EvteTia
                 inicio += 4;
                 // 9401 and 7D2009 are the same type markers the weighed-with-expiry encoder
                 // writes, so only records of this exact type are accepted.
-                if (!Status_1_PLU.Equals("9401"))
+                if (!Status_1_PLU.Equals(ConstPlu.Status_1_PLU_WeighableWithExpiration))
                     throw new Exception(string.Format("Error, no es posible decodificar PLU \'{0}\' tipo de PLU asignado incorrectamente Status_1_PLU: \'{1}\'.", NumberPlu, Status_1_PLU));
 
                 //Tipo de PLU = 3 Bytes
                 Status_2_PLU = hexData.Substring(inicio, 6).ToUpper();
                 inicio += 6;
-                if (!Status_2_PLU.Equals("7D2009"))
+                if (!Status_2_PLU.Equals(ConstPlu.Status_2_PLU_WeighableWithExpiration))
                     throw new Exception(string.Format("Error, no es posible decodificar PLU \'{0}\' tipo de PLU asignado incorrectamente Status_2_PLU: \'{1}\'.", NumberPlu, Status_2_PLU));
 
                 //Precio = 4 Bytes
@@ -214,7 +214,7 @@ namespace EvteTia
                 inicio += 2;
                 // The label format is compared case-sensitively without ToUpper, though it only
                 // contains digits.
-                if (!LabelFormat.Equals("11"))
+                if (!LabelFormat.Equals(ConstPlu.LabelFormat))
                     throw new Exception(string.Format("Error, no es posible decodificar PLU \'{0}\' formato de etiqueta debe ser \'11\', " +
                         "indica error de lectura LabelFormat: \'{1}\'.", NumberPlu, LabelFormat));
 
@@ -252,7 +252,7 @@ namespace EvteTia
                 inicio += 2;
 
                 // The font size must match the fixed 06 that the encoders always write.
-                if (!FirstLine_FontSize.Equals("06"))
+                if (!FirstLine_FontSize.Equals(ConstPlu.FontSize))
                     throw new Exception(string.Format("Error, no es posible decodificar PLU \'{0}\' tamaño de fuente diferente de \'06\'. Tamaño de fuente: \'{1}\'.", NumberPlu, FirstLine_FontSize));
 
                 //Longitud de los datos   1-47 = 1 Byte
@@ -277,7 +277,7 @@ namespace EvteTia
 
                 // A 0D byte right after the first line marks the optional second line; otherwise
                 // the next byte must be the 0C end mark.
-                if (hexData.Substring(inicio, 2).Equals("0D"))
+                if (hexData.Substring(inicio, 2).Equals(ConstPlu.SecondLineStartMark))
                 {
                     #region - Segunda parte de la descripción -
 
@@ -288,7 +288,7 @@ namespace EvteTia
                     //Tamaño de fuente = 1 Byte
                     SecondLine_FontSize = hexData.Substring(inicio, 2);
                     inicio += 2;
-                    if (!SecondLine_FontSize.Equals("06"))
+                    if (!SecondLine_FontSize.Equals(ConstPlu.FontSize))
                         throw new Exception(string.Format("Error, no es posible decodificar PLU \'{0}\' tamaño de fuente diferente de \'06\'. Tamaño de fuente segunda linea: \'{1}\'.", NumberPlu, SecondLine_FontSize));
 
                     //Longitud de los datos   1-46 = 1 Byte
@@ -328,12 +328,12 @@ namespace EvteTia
                 inicio += 2;
                 // 0C after the description and 00 as the final byte confirm the position stayed
                 // aligned through the variable-length lines.
-                if (!EndDescriptionMark.Equals("0C"))
+                if (!EndDescriptionMark.Equals(ConstPlu.EndDescriptionMark))
                     throw new Exception(string.Format("Error, no es posible decodificar PLU \'{0}\'. Se perdió la secuencia de datos luego de leer la descripción.", NumberPlu));
 
                 EndPluMark = hexData.Substring(inicio, 2);
                 inicio += 2;
-                if (!EndPluMark.Equals("00"))
+                if (!EndPluMark.Equals(ConstPlu.EndPluMark))
                     throw new Exception(string.Format("Error, no es posible decodificar PLU \'{0}\'. Se perdió la secuencia de datos luego de leer la descripción.", NumberPlu));
 
                 //Actualizar los valores de respuesta

@@ -166,7 +166,7 @@ namespace EvteTia
                 NumberPlu = numberPlu.ToString().PadLeft(8, '0');
 
                 //Elementos fijos en los datos del tipo de PLU que son los mismos en todos los pluses perecederos no pesados
-                Status_1_PLU = "9501"; Status_2_PLU = "9D2101";
+                Status_1_PLU = ConstPlu.Status_1_PLU_UnweighableWithExpiration; Status_2_PLU = ConstPlu.Status_2_PLU_UnweighableWithExpiration;
 
                 //Precio
                 if (price < 1 || price > 99999999)
@@ -176,7 +176,7 @@ namespace EvteTia
                 Price = price.ToString().PadLeft(8, '0');
 
                 //Elementos fijos
-                LabelFormat = "11";
+                LabelFormat = ConstPlu.LabelFormat;
 
                 //Tipo de código de barras
                 CodeBarFormat = ((int)codeBarFormat).ToString("X2");
@@ -204,7 +204,7 @@ namespace EvteTia
                 UnitsSymbol = "00"; //Esto no se sabe lo que representa (dejarlo en cero)
 
                 //Tamaño de la fuente
-                FirstLine_FontSize = "06";
+                FirstLine_FontSize = ConstPlu.FontSize;
                 // An empty first line is replaced by a placeholder because the reader rejects a
                 // zero-length line.
                 if ((string.IsNullOrEmpty(firstLineDescriptionDecoded)) || (firstLineDescriptionDecoded.Length < 1))
@@ -223,10 +223,10 @@ namespace EvteTia
                 if (!string.IsNullOrEmpty(secondLineDescriptionDecoded))
                 {
                     //El tamaño de la fuente de la 2ª línea de la descripción
-                    SecondLine_StartMark = "0D";
+                    SecondLine_StartMark = ConstPlu.SecondLineStartMark;
                     // The 255-character cap keeps the length within the single byte written by X2;
                     // for example 255 becomes "FF".
-                    SecondLine_FontSize = "06";
+                    SecondLine_FontSize = ConstPlu.FontSize;
                     if (secondLineDescriptionDecoded.Length > 255)
                         secondLineDescriptionDecoded = secondLineDescriptionDecoded.Substring(0, 255);
 
@@ -250,10 +250,10 @@ namespace EvteTia
                 }
 
                 //Cierre y terminación del PLU en traza
-                EndDescriptionMark = "0C";
+                EndDescriptionMark = ConstPlu.EndDescriptionMark;
                 // Every field must be set before the total is computed, since the length field
                 // depends on all of them.
-                EndPluMark = "00";
+                EndPluMark = ConstPlu.EndPluMark;
 
                 //Calcular la longitud total del registro del PLU
                 int longitudTotal = CalculateTotalLength();

@@ -160,10 +160,10 @@ namespace EvteTia
                 NumberPlu = numberPlu.ToString().PadLeft(8, '0');
 
                 //Tipo de PLU (Parte 1, 2 Bytes)
-                Status_1_PLU = "9101";
+                Status_1_PLU = ConstPlu.Status_1_PLU_UnweighableWithoutExpiration;
 
                 //Tipo de PLU (Parte 2, 3 Bytes)
-                Status_2_PLU = "9D2100";
+                Status_2_PLU = ConstPlu.Status_2_PLU_UnweighableWithoutExpiration;
 
                 //Precio
                 if (price < 1 || price > 99999999)
@@ -173,7 +173,7 @@ namespace EvteTia
                 Price = price.ToString().PadLeft(8, '0');
 
                 //Tipo de etiqueta (1 Byte)
-                LabelFormat = "11";
+                LabelFormat = ConstPlu.LabelFormat;
 
                 //Tipo de código (1 Byte)
                 CodeBarFormat = ((int)codeBarFormat).ToString("X2");
@@ -198,7 +198,7 @@ namespace EvteTia
                 UnitsSymbol = "00"; //Esto no se sabe lo que representa (dejarlo en cero)
 
                 //Tamaño de la fuente
-                FirstLine_FontSize = "06";
+                FirstLine_FontSize = ConstPlu.FontSize;
                 // An empty first line gets a placeholder text so the length byte is never zero.
                 if ((string.IsNullOrEmpty(firstLineDescriptionDecoded)) || (firstLineDescriptionDecoded.Length < 1))
                     firstLineDescriptionDecoded = "SIN DESCRIPCION";
@@ -217,9 +217,9 @@ namespace EvteTia
                 if (!string.IsNullOrEmpty(secondLineDescriptionDecoded))
                 {
                     //El tamaño de la fuente de la 2ª línea de la descripción
-                    SecondLine_StartMark = "0D";
+                    SecondLine_StartMark = ConstPlu.SecondLineStartMark;
                     // The second line is capped at 255 characters so its length fits in one byte.
-                    SecondLine_FontSize = "06";
+                    SecondLine_FontSize = ConstPlu.FontSize;
                     if (secondLineDescriptionDecoded.Length > 255)
                         secondLineDescriptionDecoded = secondLineDescriptionDecoded.Substring(0, 255);
 
@@ -243,10 +243,10 @@ namespace EvteTia
                 }
 
                 //Cierre y terminación del PLU en traza
-                EndDescriptionMark = "0C";
+                EndDescriptionMark = ConstPlu.EndDescriptionMark;
                 // All fields must be set before the total is computed, because the length depends
                 // on every one.
-                EndPluMark = "00";
+                EndPluMark = ConstPlu.EndPluMark;
 
                 //Calcular la longitud total del registro del PLU
                 int longitudTotal = CalculateTotalLength();

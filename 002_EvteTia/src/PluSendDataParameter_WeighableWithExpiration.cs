@@ -159,7 +159,7 @@ namespace EvteTia
                 NumberPlu = numberPlu.ToString().PadLeft(8, '0');
 
                 //Elementos fijos en los datos del tipo de PLU que son los mismos en todos los pluses perecederos pesados
-                Status_1_PLU = "9401"; Status_2_PLU = "7D2009";
+                Status_1_PLU = ConstPlu.Status_1_PLU_WeighableWithExpiration; Status_2_PLU = ConstPlu.Status_2_PLU_WeighableWithExpiration;
 
                 //Precio
                 if (price < 1 || price > 99999999)
@@ -169,7 +169,7 @@ namespace EvteTia
                 Price = price.ToString().PadLeft(8, '0');
 
                 //Elementos fijos
-                LabelFormat = "11";
+                LabelFormat = ConstPlu.LabelFormat;
 
                 //Tipo de código de barras
                 CodeBarFormat = ((int)codeBarFormat).ToString("X2");
@@ -194,7 +194,7 @@ namespace EvteTia
                 Reserved = "0000000000000000";
 
                 //Tamaño de la fuente
-                FirstLine_FontSize = "06";
+                FirstLine_FontSize = ConstPlu.FontSize;
                 // An empty first line gets a placeholder, since the reader rejects a zero-length
                 // first line.
                 if ((string.IsNullOrEmpty(firstLineDescriptionDecoded)) || (firstLineDescriptionDecoded.Length < 1))
@@ -214,10 +214,10 @@ namespace EvteTia
                 if (!string.IsNullOrEmpty(secondLineDescriptionDecoded))
                 {
                     //El tamaño de la fuente de la 2ª línea de la descripción
-                    SecondLine_StartMark = "0D";
+                    SecondLine_StartMark = ConstPlu.SecondLineStartMark;
                     // The second line is limited to 255 characters so its length fits in the
                     // one-byte X2 field.
-                    SecondLine_FontSize = "06";
+                    SecondLine_FontSize = ConstPlu.FontSize;
                     if (secondLineDescriptionDecoded.Length > 255)
                         secondLineDescriptionDecoded = secondLineDescriptionDecoded.Substring(0, 255);
 
@@ -239,9 +239,9 @@ namespace EvteTia
                 }
 
                 //Cierre y terminación del PLU en traza
-                EndDescriptionMark = "0C";
+                EndDescriptionMark = ConstPlu.EndDescriptionMark;
                 // The total is computed only after all fields, including both marks, are set.
-                EndPluMark = "00";
+                EndPluMark = ConstPlu.EndPluMark;
 
                 //Calcular la longitud total del registro del PLU
                 int longitudTotal = CalculateTotalLength();

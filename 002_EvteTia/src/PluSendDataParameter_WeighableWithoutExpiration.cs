@@ -148,10 +148,10 @@ namespace EvteTia
                 NumberPlu = numberPlu.ToString().PadLeft(8, '0');
 
                 //Tipo de PLU (Parte 1, 2 Bytes)
-                Status_1_PLU = "9001";
+                Status_1_PLU = ConstPlu.Status_1_PLU_WeighableWithoutExpiration;
 
                 //Tipo de PLU (Parte 2, 3 Bytes)
-                Status_2_PLU = "1D2000";
+                Status_2_PLU = ConstPlu.Status_2_PLU_WeighableWithoutExpiration;
 
                 //Precio
                 if (price < 1 || price > 99999999)
@@ -161,7 +161,7 @@ namespace EvteTia
                 Price = price.ToString().PadLeft(8, '0');
 
                 //Tipo de etiqueta (1 Byte)
-                LabelFormat = "11";
+                LabelFormat = ConstPlu.LabelFormat;
 
                 //Tipo de código (1 Byte)
                 CodeBarFormat = ((int)codeBarFormat).ToString("X2");
@@ -182,7 +182,7 @@ namespace EvteTia
                 CodeGroup = codeGroup.ToString().PadLeft(4, '0');
 
                 //Tamaño de la fuente
-                FirstLine_FontSize = "06";
+                FirstLine_FontSize = ConstPlu.FontSize;
                 // An empty first line gets a placeholder text so its length byte is never zero.
                 if ((string.IsNullOrEmpty(firstLineDescriptionDecoded)) || (firstLineDescriptionDecoded.Length < 1))
                     firstLineDescriptionDecoded = "SIN DESCRIPCION";
@@ -199,9 +199,9 @@ namespace EvteTia
                 if (!string.IsNullOrEmpty(secondLineDescriptionDecoded))
                 {
                     //El tamaño de la fuente de la 2ª línea de la descripción
-                    SecondLine_StartMark = "0D";
+                    SecondLine_StartMark = ConstPlu.SecondLineStartMark;
                     // The second line is capped at 255 characters so its length fits in one byte.
-                    SecondLine_FontSize = "06";
+                    SecondLine_FontSize = ConstPlu.FontSize;
                     if (secondLineDescriptionDecoded.Length > 255)
                         secondLineDescriptionDecoded = secondLineDescriptionDecoded.Substring(0, 255);
 
@@ -223,9 +223,9 @@ namespace EvteTia
                 }
 
                 //Cierre y terminación del PLU en traza
-                EndDescriptionMark = "0C";
+                EndDescriptionMark = ConstPlu.EndDescriptionMark;
                 // Every field must be set before the total is computed.
-                EndPluMark = "00";
+                EndPluMark = ConstPlu.EndPluMark;
 
                 //Calcular la longitud total del registro del PLU
                 int longitudTotal = CalculateTotalLength();

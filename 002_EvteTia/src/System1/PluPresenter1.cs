@@ -13,9 +13,9 @@ namespace EvteTia.System1
         /// </summary>
         public static EnumCodeBarFormat GetEnumCodeBarFormat(string enumName)
         {
-            if (enumName.Equals("08", StringComparison.InvariantCultureIgnoreCase)) return EnumCodeBarFormat.EAN13;
-            if (enumName.Equals("0A", StringComparison.InvariantCultureIgnoreCase)) return EnumCodeBarFormat.EAN8;
-            if (enumName.Equals("05", StringComparison.InvariantCultureIgnoreCase)) return EnumCodeBarFormat.UPC13;
+            if (enumName.Equals(ConstPlu.CodeBarFormat_EAN13, StringComparison.InvariantCultureIgnoreCase)) return EnumCodeBarFormat.EAN13;
+            if (enumName.Equals(ConstPlu.CodeBarFormat_EAN8, StringComparison.InvariantCultureIgnoreCase)) return EnumCodeBarFormat.EAN8;
+            if (enumName.Equals(ConstPlu.CodeBarFormat_UPC13, StringComparison.InvariantCultureIgnoreCase)) return EnumCodeBarFormat.UPC13;
 
             throw new Exception($"Error al convertir string a EnumCodeBarFormat");
 
@@ -26,8 +26,8 @@ namespace EvteTia.System1
         /// </summary>
         internal static EnumCodeBarFormat_ValueXx GetEnumCodeBarFormatValueXX(string codeBarFormatValueXX)
         {
-            if (codeBarFormatValueXX.Equals("00", StringComparison.InvariantCultureIgnoreCase)) return EnumCodeBarFormat_ValueXx.Price;
-            if (codeBarFormatValueXX.Equals("01", StringComparison.InvariantCultureIgnoreCase)) return EnumCodeBarFormat_ValueXx.Weight;
+            if (codeBarFormatValueXX.Equals(ConstPlu.CodeBarFormat_ValueXx_Price, StringComparison.InvariantCultureIgnoreCase)) return EnumCodeBarFormat_ValueXx.Price;
+            if (codeBarFormatValueXX.Equals(ConstPlu.CodeBarFormat_ValueXx_Weight, StringComparison.InvariantCultureIgnoreCase)) return EnumCodeBarFormat_ValueXx.Weight;
 
             throw new Exception($"Error al convertir string a EnumCodeBarFormat_ValueXx");
         }

@@ -55,7 +55,7 @@ namespace EvteTia
 
                         // Every record must carry length "002D" (45 bytes, i.e. 90 hex
                         // characters); any other value means the parse has lost alignment.
-                        if (!length.Equals("002D"))
+                        if (!length.Equals(ConstKey.KeyLength))
                             throw new Exception($"Error (44), no es podible decodificar teclas. Se perdió secuencia hexadecimal");
 
                         result.Add(new KeyRawDataObject(keyNumber, length, keyValue, function, reserved));

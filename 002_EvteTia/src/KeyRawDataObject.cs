@@ -19,8 +19,8 @@ namespace EvteTia
         {
             get
             {
-                if (KeyFunction == "02") return EnumKeyFunctionType.Seller;
-                else if (KeyFunction == "00") return EnumKeyFunctionType.Plu;
+                if (KeyFunction == ConstKey.KeyFunctionType_Seller) return EnumKeyFunctionType.Seller;
+                else if (KeyFunction == ConstKey.KeyFunctionType_Plu) return EnumKeyFunctionType.Plu;
                 else throw new Exception("Error de lectura. La función de la tecla no esta definida.");
             }
         }

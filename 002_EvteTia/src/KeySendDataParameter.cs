@@ -32,7 +32,7 @@ namespace EvteTia
             // The key number is written in decimal digits padded to 8.
             this.keyNumber = keyNumber.ToString().PadLeft(8, '0');
 
-            length = "002D";
+            length = ConstKey.KeyLength;
 
             this.keyValue = keyValue.ToString().PadLeft(8, '0');
 
@@ -42,7 +42,7 @@ namespace EvteTia
                 if (keyValue < 1 || keyValue > 99999)
                     throw new Exception($"Error, no es posible codificar PLU con código '{keyValue}', el código de producto debe estar entre (1-99999).");
 
-                keyFunction = "00";
+                keyFunction = ConstKey.KeyFunctionType_Plu;
             }
 
             else if (functionType == EnumKeyFunctionType.Seller)
@@ -51,7 +51,7 @@ namespace EvteTia
                 if (keyValue < 1 || keyValue > 98)   // El código de vendedor se encuentra entre 1 y 98.
                     throw new Exception("Error. El código del vendedor debe ser un valor numerico entre 1 y 98 (inclusivos).");
 
-                keyFunction = "02";
+                keyFunction = ConstKey.KeyFunctionType_Seller;
             }
 
             else

@@ -69,8 +69,8 @@ namespace EvteTia
                         else if (status_1_plu.Equals(ConstPlu.Status_1_PLU_System7500)) continue;
                         else throw new Exception("Error al decodificar PLU. Se ha perdido la secuencia de datos.");
 
-                        var result_I = iPlu.FillProperties(pluHex);
-                        if (!result_I.Ok) throw new Exception(result_I.ErrorMessage);
+                        var fillResult = iPlu.FillProperties(pluHex);
+                        if (!fillResult.Ok) throw new Exception(fillResult.ErrorMessage);
 
                         result.Data.Add(iPlu);
 

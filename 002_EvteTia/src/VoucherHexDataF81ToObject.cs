@@ -146,7 +146,7 @@ namespace EvteTia
             VoucherRawDataObject result;
             VoucherRawHeader newHeader = null;
             VoucherRawDetails newDetail = null;
-            string csvError = "";
+            string msgError = "";
 
             try
             {
@@ -169,13 +169,13 @@ namespace EvteTia
             }
             catch (Exception ex)
             {
-                csvError = ex.Message;
+                msgError = ex.Message;
             }
             finally
             {
                 // Runs in finally so a voucher always comes back; after a failure its detail list
                 // holds one null entry.
-                result = new VoucherRawDataObject(newHeader, new List<VoucherRawDetails> { newDetail }, csvError);
+                result = new VoucherRawDataObject(newHeader, new List<VoucherRawDetails> { newDetail }, msgError);
             }
 
             return result;

@@ -38,7 +38,7 @@ namespace EvteTia
 
                 //Run digicom process
                 Cmd cmd = new Cmd();
-                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.DepartmentsClearF32Commnad(ip), workingDirectory, timeout);
+                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.DepartmentsClearF32Command(ip), workingDirectory, timeout);
                 // Any failure of the process is reported with the timeout text, and the process
                 // error text is added after it.
                 if (!mainProcessResult.isSuccess)

@@ -37,7 +37,7 @@ namespace EvteTia
 
 		#region FM Departments Commnads
 
-		internal static string DepartmentsClearF32Commnad(IPAddress ip) => $@"/C Famadigi.fm DELFI 32 {ip}";
+		internal static string DepartmentsClearF32Command(IPAddress ip) => $@"/C Famadigi.fm DELFI 32 {ip}";
 		internal static string DepartmentsGetF32Command(IPAddress ip) => $@"/C Famadigi.fm RD 32 {ip}";
 		internal static string DepartmentsSendF32Command(IPAddress ip) => $@"/C Famadigi.fm WR 32 {ip}";
 
@@ -45,7 +45,7 @@ namespace EvteTia
 
 		#region FM Group Commands
 
-		internal static string GroupClearF35Commnad(IPAddress ip) => $@"/C Famadigi.fm DELFI 35 {ip}";
+		internal static string GroupClearF35Command(IPAddress ip) => $@"/C Famadigi.fm DELFI 35 {ip}";
 		internal static string GroupGetF35Command(IPAddress ip) => $@"/C Famadigi.fm RD 35 {ip}";
 		internal static string GroupSendF35Command(IPAddress ip) => $@"/C Famadigi.fm WR 35 {ip}";
 
@@ -57,7 +57,7 @@ namespace EvteTia
 		/// For every file number the same pattern holds: DELFI clears, RD reads and WR writes the
 		/// SM{ip}F{n}.DAT file in the working folder.
 		/// </summary>
-		internal static string PluClearF37Commnad(IPAddress ip) => $@"/C Famadigi.fm DELFI 37 {ip}";
+		internal static string PluClearF37Command(IPAddress ip) => $@"/C Famadigi.fm DELFI 37 {ip}";
 		internal static string PluGetF37Command(IPAddress ip) => $@"/C Famadigi.fm RD 37 {ip}";
 		internal static string PluSendF37Command(IPAddress ip) => $@"/C Famadigi.fm WR 37 {ip}";
 
@@ -65,7 +65,7 @@ namespace EvteTia
 
 		#region FM Seller Commands
 
-		internal static string SellerClearF68Commnad(IPAddress ip) => $@"/C Famadigi.fm DELFI 68 {ip}";
+		internal static string SellerClearF68Command(IPAddress ip) => $@"/C Famadigi.fm DELFI 68 {ip}";
 		internal static string SellerGetF68Command(IPAddress ip) => $@"/C Famadigi.fm RD 68 {ip}";
 		internal static string SellerSendF68Command(IPAddress ip) => $@"/C Famadigi.fm WR 68 {ip}";
 
@@ -73,7 +73,7 @@ namespace EvteTia
 
 		#region FM Key
 
-		internal static string KeyClearF65Commnad(IPAddress ip) => $@"/C Famadigi.fm DELFI 65 {ip}";
+		internal static string KeyClearF65Command(IPAddress ip) => $@"/C Famadigi.fm DELFI 65 {ip}";
 		internal static string KeyGetF65Command(IPAddress ip) => $@"/C Famadigi.fm RD 65 {ip}";
 		internal static string KeySendF65Command(IPAddress ip) => $@"/C Famadigi.fm WR 65 {ip}";
 

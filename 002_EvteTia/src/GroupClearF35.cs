@@ -37,7 +37,7 @@ namespace EvteTia
 
                 //Run digicom process
                 Cmd cmd = new Cmd();
-                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.GroupClearF35Commnad(ip), workingDirectory, timeout);
+                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.GroupClearF35Command(ip), workingDirectory, timeout);
                 // Any failure of the process is reported with the timeout wording.
                 if (!mainProcessResult.isSuccess)
                     throw new Exception($"Error. El proceso de eliminado de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);

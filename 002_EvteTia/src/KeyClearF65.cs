@@ -46,7 +46,7 @@ namespace EvteTia
                 //---------------------------------------- Send Command
                 var cmd = new Cmd();
 
-                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.KeyClearF65Commnad(ip), workingDirectory, timeout, "CMD.EXE");
+                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.KeyClearF65Command(ip), workingDirectory, timeout, "CMD.EXE");
 
                 // ||||||||||||||||||  PROCESS SECTION END |||||||||||||||||||||||||
 

@@ -40,7 +40,7 @@ namespace EvteTia
                 #region PLU CLEAR
 
                 var cmd = new Cmd();
-                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.PluClearF37Commnad(ip), workingDirectory, timeout, "CMD.EXE");
+                var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.PluClearF37Command(ip), workingDirectory, timeout, "CMD.EXE");
                 if (!mainProcessResult.isSuccess) throw new Exception($"Error. El proceso de eliminado de PLUs digicom fue cancelado por tardar más de {timeout} segundos." + mainProcessResult.errorMsg);
 
                 #endregion

@@ -43,7 +43,7 @@ namespace EvteTia
 
 				Cmd cmd = new Cmd();
 
-				var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.SellerClearF68Commnad(ip), workingDirectory, timeout, "CMD.EXE");
+				var mainProcessResult = await cmd.SendCommandWithHiddenProcess(DigicomCommands.SellerClearF68Command(ip), workingDirectory, timeout, "CMD.EXE");
 
 				if (!mainProcessResult.isSuccess)
 					throw new Exception($@"Error. El proceso de eliminado de vendedores digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);

@@ -51,8 +51,8 @@ namespace EvteTia
                 // ||||||||||||||||||  PROCESS SECTION END |||||||||||||||||||||||||
 
 
-                if (!mainProcessResult.Item1)
-                    throw new Exception($"Error. El proceso de eliminado de teclas digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.Item2);
+                if (!mainProcessResult.isSuccess)
+                    throw new Exception($"Error. El proceso de eliminado de teclas digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
 
                 // Check result

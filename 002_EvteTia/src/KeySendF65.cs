@@ -68,8 +68,8 @@ namespace EvteTia
                 // ||||||||||||||||||  PROCESS SECTION END |||||||||||||||||||||||||
 
 
-                if (!mainProcessResult.Item1)
-                    throw new Exception($"Error. El proceso de asignación de teclas digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.Item2);
+                if (!mainProcessResult.isSuccess)
+                    throw new Exception($"Error. El proceso de asignación de teclas digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
                 // Check result       
                 if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'

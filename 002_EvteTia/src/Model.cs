@@ -59,8 +59,8 @@ namespace EvteTia
                 // ||||||||||||||||||  PROCESS SECTION END |||||||||||||||||||||||||
 
                 // Check response
-                if (!mainProcessResult.Item1)
-                    throw new Exception($"Error. El proceso digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.Item2);
+                if (!mainProcessResult.isSuccess)
+                    throw new Exception($"Error. El proceso digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
                 if (!File.Exists(resultFilePath))
                     throw new Exception("No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");

@@ -14,18 +14,18 @@ namespace EvteTia.System1
         /// </summary>
         public DepartmentPeldarexFormatDataObject Convert(DepartmentRawDataObject rawData)
         {
-            DepartmentPeldarexFormatDataObject DepDataObject = new DepartmentPeldarexFormatDataObject();
+            DepartmentPeldarexFormatDataObject dataObject = new DepartmentPeldarexFormatDataObject();
 
             //Costuomizacion de valores
             if (!int.TryParse(rawData.Code, out int codInt)) throw new Exception($"Error, no es posible convertir el código de departamento '{rawData.Code}' en valor numérico.");
-            DepDataObject.Code = codInt;
+            dataObject.Code = codInt;
 
-            DepDataObject.Description = HexConverter.Decode(rawData.Description);
+            dataObject.Description = HexConverter.Decode(rawData.Description);
 
             // Trim on the decoded text fails if Decode returns null.
-            if (string.IsNullOrEmpty(DepDataObject.Description.Trim())) DepDataObject.Description = "DESCONOCIDA";
+            if (string.IsNullOrEmpty(dataObject.Description.Trim())) dataObject.Description = "DESCONOCIDA";
 
-            return DepDataObject;
+            return dataObject;
         }
     }
 }

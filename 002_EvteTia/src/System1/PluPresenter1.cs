@@ -44,7 +44,7 @@ namespace EvteTia.System1
         public PluPeldarexFormatDataObject Convert(IPluRawData rawData)
         {
 
-            var PluDataObjet = new PluPeldarexFormatDataObject
+            var dataObject = new PluPeldarexFormatDataObject
             {
                 PluType = rawData.PluType,
                 DataOk = rawData.DataOk,
@@ -60,24 +60,24 @@ namespace EvteTia.System1
 
             // The casts require the raw object's class to match its PluType, or an
             // InvalidCastException follows.
-            switch (PluDataObjet.PluType)
+            switch (dataObject.PluType)
             {
                 case EnumPluType.WeighableWithExpiration:
-                    PluDataObjet.ExpirationDays = int.Parse(((PluRawData_WeighableWithExpiration)rawData).ExpirationDays);
+                    dataObject.ExpirationDays = int.Parse(((PluRawData_WeighableWithExpiration)rawData).ExpirationDays);
                     break;
                 case EnumPluType.UnweighableWithExpiration:
-                    PluDataObjet.ExpirationDays = int.Parse(((PluRawData_UnweighableWithExpiration)rawData).ExpirationDays);
-                    PluDataObjet.UnitsQuantity = int.Parse(((PluRawData_UnweighableWithExpiration)rawData).UnitsQuantity);
+                    dataObject.ExpirationDays = int.Parse(((PluRawData_UnweighableWithExpiration)rawData).ExpirationDays);
+                    dataObject.UnitsQuantity = int.Parse(((PluRawData_UnweighableWithExpiration)rawData).UnitsQuantity);
                     break;
                 case EnumPluType.UnweighableWithoutExpiration:
-                    PluDataObjet.UnitsQuantity = int.Parse(((PluRawData_UnweighableWithoutExpiration)rawData).UnitsQuantity);
+                    dataObject.UnitsQuantity = int.Parse(((PluRawData_UnweighableWithoutExpiration)rawData).UnitsQuantity);
                     break;
                 // Weighable items without expiration leave both optional fields null.
                 case EnumPluType.WeighableWithoutExpiration:
                     break;
             }
 
-            return PluDataObjet;
+            return dataObject;
         }
     }
 }

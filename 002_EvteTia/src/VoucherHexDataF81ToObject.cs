@@ -62,10 +62,10 @@ namespace EvteTia
                     for (int index = 0; index < voucherCounter; index++)
                     {
                         // Block start offset; block 1 starts at character 728.
-                        int currentFactor = index * voucherDataLength;
+                        int currentOffset = index * voucherDataLength;
                         // Voucher number, compared as raw hex text against the discard list and
                         // existing headers.
-                        string numVale = hexData.Substring(currentFactor, 4);
+                        string numVale = hexData.Substring(currentOffset, 4);
 
                         //Determina si el index esta en la lista de exclusión
                         if (voucherNumberToDiscard.Contains(numVale))
@@ -82,7 +82,7 @@ namespace EvteTia
                             if (currentVoucherRawData == null)
                             {
                                 //Si el valor no existe en result
-                                currentVoucherRawData = CreateNewVoucher(hexData, currentFactor);
+                                currentVoucherRawData = CreateNewVoucher(hexData, currentOffset);
 
                                 //Agregar el codigo a la tabla
                                 result.Item1.Add(currentVoucherRawData);
@@ -90,7 +90,7 @@ namespace EvteTia
                             else
                             {
                                 //Agregar el codigo a la tabla
-                                AddNewDetail(hexData, currentFactor, ref currentVoucherRawData);
+                                AddNewDetail(hexData, currentOffset, ref currentVoucherRawData);
                             }
 
                         }
@@ -109,25 +109,25 @@ namespace EvteTia
         }
 
         /// <summary>
-        /// Appends one line item from the block at factor; failures are stored in Error instead of
+        /// Appends one line item from the block at offset; failures are stored in Error instead of
         /// thrown.
         /// </summary>
-        private static void AddNewDetail(string hexData, int factor, ref VoucherRawDataObject voucherDataDecode)
+        private static void AddNewDetail(string hexData, int offset, ref VoucherRawDataObject voucherDataDecode)
         {
             try
             {
                 // The header date is overwritten on every later block, so the last block of a
                 // voucher decides it.
-                voucherDataDecode.Header.FechayHora = hexData.Substring(factor + 214, 10);
+                voucherDataDecode.Header.FechayHora = hexData.Substring(offset + 214, 10);
                 voucherDataDecode.Details.Add(new VoucherRawDetails()
                 {
-                    NroItem = hexData.Substring(factor + 4, 4),
-                    CodigoPLU = hexData.Substring(factor + 20, 8),
-                    Eliminado = hexData.Substring(factor + 12, 2),
-                    Cantidad = hexData.Substring(factor + 36, 8),
-                    Peso = hexData.Substring(factor + 44, 8),
-                    PrecioPorKilo = hexData.Substring(factor + 52, 8),
-                    PrecioVenta = hexData.Substring(factor + 84, 8)
+                    NroItem = hexData.Substring(offset + 4, 4),
+                    CodigoPLU = hexData.Substring(offset + 20, 8),
+                    Eliminado = hexData.Substring(offset + 12, 2),
+                    Cantidad = hexData.Substring(offset + 36, 8),
+                    Peso = hexData.Substring(offset + 44, 8),
+                    PrecioPorKilo = hexData.Substring(offset + 52, 8),
+                    PrecioVenta = hexData.Substring(offset + 84, 8)
                 });
             }
             catch (Exception ex)
@@ -141,7 +141,7 @@ namespace EvteTia
         /// Builds a voucher from its first block; a slicing failure still yields an object, with
         /// null parts and the error text.
         /// </summary>
-        private static VoucherRawDataObject CreateNewVoucher(string hexData, int factor)
+        private static VoucherRawDataObject CreateNewVoucher(string hexData, int offset)
         {
             VoucherRawDataObject result;
             VoucherRawHeader newHeader = null;
@@ -152,19 +152,19 @@ namespace EvteTia
             {
                 newHeader = new VoucherRawHeader()
                 {
-                    NroVale = hexData.Substring(factor, 4),
-                    CodigoVendedor = hexData.Substring(factor + 162, 4),
-                    FechayHora = hexData.Substring(factor + 214, 10)
+                    NroVale = hexData.Substring(offset, 4),
+                    CodigoVendedor = hexData.Substring(offset + 162, 4),
+                    FechayHora = hexData.Substring(offset + 214, 10)
                 };
                 newDetail = new VoucherRawDetails
                 {
-                    NroItem = hexData.Substring(factor + 4, 4),
-                    CodigoPLU = hexData.Substring(factor + 20, 8),
-                    Eliminado = hexData.Substring(factor + 12, 2),
-                    Cantidad = hexData.Substring(factor + 36, 8),
-                    Peso = hexData.Substring(factor + 44, 8),
-                    PrecioPorKilo = hexData.Substring(factor + 52, 8),
-                    PrecioVenta = hexData.Substring(factor + 84, 8)
+                    NroItem = hexData.Substring(offset + 4, 4),
+                    CodigoPLU = hexData.Substring(offset + 20, 8),
+                    Eliminado = hexData.Substring(offset + 12, 2),
+                    Cantidad = hexData.Substring(offset + 36, 8),
+                    Peso = hexData.Substring(offset + 44, 8),
+                    PrecioPorKilo = hexData.Substring(offset + 52, 8),
+                    PrecioVenta = hexData.Substring(offset + 84, 8)
                 };
             }
             catch (Exception ex)

@@ -4,7 +4,6 @@ Imports System.Threading
 Imports System.Threading.Tasks
 Imports PeldarexUtiles
 Imports EvteTia
-Imports ObriTor.Core
 Imports PeldarexAyudantes
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _

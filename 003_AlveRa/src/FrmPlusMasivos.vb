@@ -4,7 +4,6 @@ Imports System.Threading
 Imports EvteTia
 Imports PeldarexUtiles
 Imports DevComponents.DotNetBar.Controls
-Imports PeldarexUtiles.Validaciones
 Imports ObriTor.Helpers
 #End Region
 

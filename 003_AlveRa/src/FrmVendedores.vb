@@ -269,7 +269,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         ' models go directly through scaleSeller. An empty Item2 means success, and Item1 then
         ' holds the report text.
         If EsCsv(modelScale) Then
-            Dim result = Await Me.LeerVendedoresBalanzaCsvAsync(ip, userFTP, passFTP, scaleSellerCsv)
+            Dim result = Await LeerVendedoresBalanzaCsvAsync(ip, userFTP, passFTP, scaleSellerCsv)
             If String.IsNullOrEmpty(result.Item2) Then
                 Dim frmVisorTxxt As New FrmVisorTexto("VENDEDORES", $"BALANZA '{ip.ToString}'", result.Item1)
                 frmVisorTxxt.Show()
@@ -278,7 +278,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
             End If
         Else
 
-            Dim Result = Await Me.LeerVendedoresBalanzaAsStringAsync(ip, scaleSeller)
+            Dim Result = Await LeerVendedoresBalanzaAsStringAsync(ip, scaleSeller)
             If String.IsNullOrEmpty(Result.Item2) Then
                 Dim frmVisorTxxt As New FrmVisorTexto("VENDEDORES", $"BALANZA '{ip.ToString}'", Result.Item1)
                 frmVisorTxxt.Show()
@@ -294,14 +294,14 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         ActivateProgressBar(True)
 
         If EsCsv(modelScale) Then
-            Dim err = Await Me.LimpiarDatosCsvBalanzaAsync(ip, userFTP, passFTP, scaleSellerCsv)
+            Dim err = Await LimpiarDatosCsvBalanzaAsync(ip, userFTP, passFTP, scaleSellerCsv)
             If err.Item1 Then
                 MessageBox.Show("Eliminado exitoso", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 MessageBox.Show(err.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Else
-            Dim Resultado = Await Me.LimpiarDatosBalanzaAsync(ip, scaleSeller)
+            Dim Resultado = Await LimpiarDatosBalanzaAsync(ip, scaleSeller)
             If Resultado.Item1 Then
                 MessageBox.Show("Eliminado exitoso", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else

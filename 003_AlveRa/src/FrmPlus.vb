@@ -121,9 +121,9 @@ Partial Public Class FrmPlus
     ''' A token stays tied to the source it came from, so a new source also needs a fresh token
     ''' taken from it.
     ''' </summary>
-    Private cancellationTokenSource As Threading.CancellationTokenSource
+    Private cancellationTokenSource As CancellationTokenSource
 
-    Private cancellationToken As Threading.CancellationToken
+    Private cancellationToken As CancellationToken
 
     Private showProgressBar As Boolean
 
@@ -167,7 +167,7 @@ Partial Public Class FrmPlus
             Return
         End If
 
-        cancellationTokenSource = New Threading.CancellationTokenSource
+        cancellationTokenSource = New CancellationTokenSource
         cancellationToken = cancellationTokenSource.Token
 
         dgvDetalle.AutoGenerateColumns = False

@@ -235,13 +235,13 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
     Private Sub TxbPasswordVend_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxbPasswordVend.KeyPress
         Dim c As Char = e.KeyChar
         'El proximo If acepta solo numeros (de "0" a "9") y la tecla de retroceso.
-        If Not Char.IsDigit(c) AndAlso c <> Microsoft.VisualBasic.ChrW(Keys.Back) Then
+        If Not Char.IsDigit(c) AndAlso c <> ChrW(Keys.Back) Then
             'Si no... no nos deja ingresar esta tecla. (hacemos como sino la hubieramos presionado)
             e.Handled = True
         End If
         Dim password As String = TxbPasswordVend.Text
         'El proximo If recibe hasta 6 numeros o la tecla de retroceso.
-        If c <> Microsoft.VisualBasic.ChrW(Keys.Back) And password.Length + 1 > 6 Then
+        If c <> ChrW(Keys.Back) And password.Length + 1 > 6 Then
             'Si no... no nos deja ingresar esta tecla. (hacemos como sino la hubieramos presionado)
             e.Handled = True
         End If

@@ -17,9 +17,9 @@ Public Class ValesPeldarexGestorBd
 
         Dim resultadoTotal = (False, "")
 
-        Using conexion As New SqlClient.SqlConnection(Me.cadenaConexion)
+        Using conexion As New SqlConnection(Me.cadenaConexion)
 
-            Using comando As New SqlClient.SqlCommand("sp_pvtValesNpInsAutoBloqueante")
+            Using comando As New SqlCommand("sp_pvtValesNpInsAutoBloqueante")
                 comando.CommandType = CommandType.StoredProcedure
                 comando.Connection = conexion
 
@@ -74,9 +74,9 @@ Public Class ValesPeldarexGestorBd
 
         Dim resultadoTotal = (False, "")
 
-        Using conexion As New SqlClient.SqlConnection(Me.cadenaConexion)
+        Using conexion As New SqlConnection(Me.cadenaConexion)
 
-            Using comando As New SqlClient.SqlCommand("sp_pvtValesNpInsAutoBloqueante")
+            Using comando As New SqlCommand("sp_pvtValesNpInsAutoBloqueante")
                 comando.CommandType = CommandType.StoredProcedure
                 comando.Connection = conexion
 

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports ObriTor
 Imports PeldarexUtilesCSharp
 
 Public Class FrmMenuPrincipal
@@ -896,7 +897,7 @@ Public Class FrmMenuPrincipal
             If Estado = enumEstadoLectorVales.Activando Then
                 Dim balanzasBorrarBuffer As New List(Of ScaleControl)
                 For Each balanza As ScaleControl In Balanzas
-                    If balanza.Modelo <> 1 Or balanza.Habilitado = False Or Not (cmbBalanzasFiltroSucursales.SelectedValue = 0 OrElse cmbBalanzasFiltroSucursales.SelectedValue = balanza.SucursalCodigo) Then
+                    If balanza.Modelo <> EnumScalesModel.DI_15p Or balanza.Habilitado = False Or Not (cmbBalanzasFiltroSucursales.SelectedValue = 0 OrElse cmbBalanzasFiltroSucursales.SelectedValue = balanza.SucursalCodigo) Then
                         Continue For
                     End If
                     balanzasBorrarBuffer.Add(balanza)
@@ -927,7 +928,7 @@ Public Class FrmMenuPrincipal
                     ' uses LeerAsync, CrearNotaPedido and ValesBalanzaEliminador by IP only. Both
                     ' branches follow the same steps, so a change to one usually belongs in the
                     ' other.
-                    If balanza.Modelo = 3 Or balanza.Modelo = 4 Then
+                    If balanza.Modelo = EnumScalesModel.DIGI_SM_120 Or balanza.Modelo = EnumScalesModel.DIGI_SM_60 Then
                         Dim t2 = Await balanzaClaseLectora.LeerCsvAsync()
                         ' A missing result skips the scale without touching its Ok flag.
                         If IsNothing(t2) OrElse IsNothing(t2.Item1) Then

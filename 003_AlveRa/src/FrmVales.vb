@@ -1,3 +1,4 @@
+Imports ObriTor
 Imports PeldarexUtiles
 
 ''' <summary>
@@ -89,7 +90,7 @@ Public Class FrmVales
         vales.Columns.Add("monto", GetType(Decimal))
 
         Dim resultado As (IEnumerable(Of Object), String)
-        If balanza.Modelo = 3 Or balanza.Modelo = 4 Then
+        If balanza.Modelo = EnumScalesModel.DIGI_SM_120 Or balanza.Modelo = EnumScalesModel.DIGI_SM_60 Then
             Dim leidos = Await LeerValesCsvAsync()
             resultado = (leidos.Item2, leidos.Item3)
         Else
@@ -112,7 +113,7 @@ Public Class FrmVales
     ''' Borra todos los vales: las balanzas Famadigi de una vez (F81), las CSV vale por vale.
     ''' </summary>
     Friend Async Function LimpiarValesAsync() As Task(Of (Boolean, String))
-        If balanza.Modelo = 3 Or balanza.Modelo = 4 Then Return Await LimpiarValesCsvAsync()
+        If balanza.Modelo = EnumScalesModel.DIGI_SM_120 Or balanza.Modelo = EnumScalesModel.DIGI_SM_60 Then Return Await LimpiarValesCsvAsync()
         Return Await scaleVoucher.ClearBufferAsync(balanza.Ip, 10000)
     End Function
 
@@ -122,9 +123,9 @@ Public Class FrmVales
     ''' </summary>
     Private Async Function LeerValesCsvAsync() As Task(Of (List(Of BraleNo.VoucherCsvRawDataObject), List(Of BraleNo.VoucherPeldarexFormatDataObject), String))
         Dim retdata = (New List(Of BraleNo.VoucherCsvRawDataObject), New List(Of BraleNo.VoucherPeldarexFormatDataObject), "")
-        Dim voucherCsv As BraleNo.VoucherCsv = If(balanza.Modelo = 4, CType(scaleVoucherCsv60, BraleNo.VoucherCsv), scaleVoucherCsv80)
+        Dim voucherCsv As BraleNo.VoucherCsv = If(balanza.Modelo = EnumScalesModel.DIGI_SM_60, CType(scaleVoucherCsv60, BraleNo.VoucherCsv), scaleVoucherCsv80)
 
-        Dim archivos = If(balanza.Modelo = 4,
+        Dim archivos = If(balanza.Modelo = EnumScalesModel.DIGI_SM_60,
                           Await scaleVoucherCsv60.GetCsvDataAsync(balanza.Ip, balanza.UserFtp, balanza.PassFtp, 10000),
                           Await scaleVoucherCsv80.GetCsvDataAsync(balanza.Ip, balanza.UserFtp, balanza.PassFtp, 10000))
         If Not String.IsNullOrEmpty(archivos.Item3) Then
@@ -147,7 +148,7 @@ Public Class FrmVales
     ''' Borra los vales de uno en uno; cada borrado envía a la balanza los vales que aún quedan.
     ''' </summary>
     Private Async Function LimpiarValesCsvAsync() As Task(Of (Boolean, String))
-        Dim voucherCsv As BraleNo.VoucherCsv = If(balanza.Modelo = 4, CType(scaleVoucherCsv60, BraleNo.VoucherCsv), scaleVoucherCsv80)
+        Dim voucherCsv As BraleNo.VoucherCsv = If(balanza.Modelo = EnumScalesModel.DIGI_SM_60, CType(scaleVoucherCsv60, BraleNo.VoucherCsv), scaleVoucherCsv80)
         Dim leidos = Await LeerValesCsvAsync()
         If Not String.IsNullOrEmpty(leidos.Item3) Then Return (False, leidos.Item3)
 

@@ -400,7 +400,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
                         New BraleNo.SellerRawDataObject(
                         CType(itm.Cells(dgvDetalleCodigo.Index).Value, String),
                         "0",
-                        CType(itm.Cells(dgvDetalleDescripcion.Index).Value.ToString.PadRight(16, " "c).Substring(0, 16).TrimEnd, String),
+                        itm.Cells(dgvDetalleDescripcion.Index).Value.ToString.PadRight(16, " "c).Substring(0, 16).TrimEnd,
                         clavePosicion,
                         0
                         )

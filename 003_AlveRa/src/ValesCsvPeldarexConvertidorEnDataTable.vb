@@ -53,7 +53,7 @@ Public Class ValesCsvPeldarexConvertidorEnDataTable
                            ' if the scale id has two digits, the number has at most four and the
                            ' total prints in at most six characters. Decimal ToString follows the
                            ' current culture and keeps the value's scale.
-                           Dim codigoBarraFormatoEAN13 As String = CStr(Me.idBalanza) & vale.ToString.PadLeft(4, "0"c) & montoTotal.ToString.PadLeft(6, "0"c)
+                           Dim codigoBarraFormatoEAN13 As String = Me.idBalanza & vale.ToString.PadLeft(4, "0"c) & montoTotal.ToString.PadLeft(6, "0"c)
                            ' Appends the first item of the checksum result to the body.
                            codigoBarraFormatoEAN13 &= Utiles.ChecksumEAN13(codigoBarraFormatoEAN13).Item1
                            rpta.Rows.Add(vale, voucher.Header.Fecha, montoTotal, Me.codloc, Me.idBalanza, codigoBarraFormatoEAN13, Me.loging)

@@ -53,7 +53,7 @@ Public Class ValesPeldarexConvertidorEnDataTable
                 ' PadLeft never truncates, so longer values lengthen the code.
                 Dim codigo = idBalanza & nroVale.ToString().PadLeft(4, "0"c) & monto.ToString().PadLeft(6, "0"c)
                 ' Item1 of the checksum result is appended as the final character.
-                codigo &= CStr(Utiles.ChecksumEAN13(codigo).Item1)
+                codigo &= Utiles.ChecksumEAN13(codigo).Item1
 
                 ' Rows.Add fills columns by position, so these values must follow the column order
                 ' declared above.

@@ -14,9 +14,9 @@ Public Class FrmMenuPrincipal
     ''' in the panel. Import swaps in a new list object.
     ''' </summary>
     Public Balanzas As New List(Of ScaleControl)
-    Private _flowPanelBalanzasCantidad = 0
+    Private _flowPanelBalanzasCantidad As Integer = 0
     Private _balanzasCantidad = 0
-    Private _balanzasCantidadHabilitada As String
+    Private _balanzasCantidadHabilitada As Integer
     Private _balanzasCantidadDeshabilitada As Integer
     Private _capturadorValesActivo As Boolean
     Private cancellationTokenSource As New Threading.CancellationTokenSource
@@ -130,7 +130,7 @@ Public Class FrmMenuPrincipal
 
     Public Property FlowPanelBalanzasCantidad As Integer
         Get
-            Return CInt(_flowPanelBalanzasCantidad)
+            Return _flowPanelBalanzasCantidad
         End Get
         Set(value As Integer)
             _flowPanelBalanzasCantidad = value
@@ -152,7 +152,7 @@ Public Class FrmMenuPrincipal
 
     Public Property BalanzasCantidadHabilitada As Integer
         Get
-            Return CInt(_balanzasCantidadHabilitada)
+            Return _balanzasCantidadHabilitada
         End Get
         Set(value As Integer)
             _balanzasCantidadHabilitada = value

@@ -494,8 +494,7 @@ Public Class FrmMenuPrincipal
 
             control.Ip = newIp
         Catch ex As Exception
-            Dim mensaje As String = ex.Message
-            MessageBox.Show(mensaje, "")
+            MessageBox.Show(ex.Message, "")
         End Try
     End Sub
     Private Sub Sucursal_DoubleClick(control As ScaleControl)
@@ -520,8 +519,7 @@ Public Class FrmMenuPrincipal
                 Throw New Exception("Operación abortada. Datos inválidos.")
             End If
         Catch ex As Exception
-            Dim mensaje As String = ex.Message
-            MessageBox.Show(mensaje, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub Id_DoubleClick(control As ScaleControl)
@@ -551,8 +549,7 @@ Public Class FrmMenuPrincipal
 
             control.IdBalanza = idByte
         Catch ex As Exception
-            Dim mensaje As String = ex.Message
-            MessageBox.Show(mensaje, "")
+            MessageBox.Show(ex.Message, "")
         End Try
     End Sub
 
@@ -1083,8 +1080,7 @@ Public Class FrmMenuPrincipal
                     mensajes.Add($"Buffer F82 error de borrado. Balanza '{balanza.Ip}'. {tupla.Item2}.")
                 End If
             Catch ex As Exception
-                Dim errorCatch As String = ex.Message
-                mensajes.Add(errorCatch)
+                mensajes.Add(ex.Message)
             End Try
         Next
         Return mensajes

@@ -588,9 +588,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
     ''' Item2 late-bound.
     ''' </summary>
     Public Shared Async Function LimpiarDatosBalanzaAsync(ip As System.Net.IPAddress, scaleSeller As Seller) As Task(Of Object)
-        Dim Resultado As (Boolean, String) = (False, "")
-        Resultado = Await scaleSeller.ClearBufferF68Async(ip, 10000)
-        Return Resultado
+        Return Await scaleSeller.ClearBufferF68Async(ip, 10000)
 
     End Function
     ''' <summary>

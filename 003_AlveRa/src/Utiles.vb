@@ -4,11 +4,7 @@ Imports System.Text.RegularExpressions
 Public Module Utiles
 
     Public Function CrearCadenaConexion(dataSource As String, initialCatalog As String, user As String, password As String) As String
-        Dim r As String = ""
-
-        r = String.Format("Data Source= {0};Min Pool Size=0;Max Pool Size=10024;Pooling=true;Initial Catalog={1};Persist Security Info=False;User ID={2};Password={3};Connect Timeout=40", dataSource, initialCatalog, user, password)
-
-        Return r
+        Return String.Format("Data Source= {0};Min Pool Size=0;Max Pool Size=10024;Pooling=true;Initial Catalog={1};Persist Security Info=False;User ID={2};Password={3};Connect Timeout=40", dataSource, initialCatalog, user, password)
     End Function
 
     Public Function ValidarConexion(cadena As String) As Boolean
@@ -33,7 +29,6 @@ Public Module Utiles
 
     Public Function ChecksumEAN13(barcode As String) As (id As Integer, [error] As String)
         Dim retorno As (id As Integer, [error] As String) = (0, "")
-        Dim codigo As String = barcode
         Dim peso3 As Integer = 0
         Dim peso1 As Integer = 0
         Dim n As Integer = 11
@@ -43,9 +38,9 @@ Public Module Utiles
             ' Example: "000000000001" gives sum 3, check digit 7.
             For i = 1 To 12
                 If i Mod 2 Then
-                    peso1 = peso1 + Val(codigo(n))
+                    peso1 = peso1 + Val(barcode(n))
                 Else
-                    peso3 = peso3 + Val(codigo(n))
+                    peso3 = peso3 + Val(barcode(n))
                 End If
                 n = n - 1
             Next

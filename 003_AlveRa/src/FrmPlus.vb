@@ -133,8 +133,6 @@ Partial Public Class FrmPlus
     ''' </summary>
     Private progressBarValue As Byte
 
-    Private blockObject As Boolean
-
   ''' <summary>
   ''' The property starts as False until code sets it.
   ''' </summary>

@@ -73,8 +73,6 @@ Partial Public Class FrmPlusMasivos
     Dim progressBarValue As Byte
     Public Property IsClosed As Boolean
 
-    Private blockObject As Boolean
-
 #End Region
 
     Public Sub New(gestorBd As IPeldarexConexion, balanzas As List(Of ScaleControl), scalePlu As Plu, scalePluCsv As BraleNo.Plu80, scalePluCsv60 As BraleNo.Plu60)

@@ -7,7 +7,6 @@ Public Class PersistenciaLocal
 
     Public Function GuardarBalanzas(ByRef balanzas As List(Of ScaleControl), ByRef errorMsg As String) As Boolean
 
-        Dim resultado As Boolean = False
         Dim cadenaFinal As String = ""
         errorMsg = ""
 
@@ -35,8 +34,6 @@ Public Class PersistenciaLocal
     End Function
 
     Public Function LeerBalanzas(ByRef balanzas As List(Of ScaleControl), ByRef errorMsg As String) As Boolean
-        Dim resultado As Boolean = False
-
         Try
             ' No stored data is reported as a failure, not an empty list.
             If String.IsNullOrEmpty(My.Settings.BalanzasSerializadas) Then Throw New Exception("No hay datos guardados.")

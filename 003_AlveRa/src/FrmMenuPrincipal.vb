@@ -201,8 +201,8 @@ Public Class FrmMenuPrincipal
         ' either task starts. Cancelling the source in Closing then stops them.
         cancellationToken = cancellationTokenSource.Token
         AddHandler MasterLog.Notificaciones, AddressOf Notificaciones
-        Dim error1 As String = ""
-        If Not Persistencia.LeerBalanzas(Balanzas, error1) Then MasterLog.Notificar(error1)
+        Dim mensajeError As String = ""
+        If Not Persistencia.LeerBalanzas(Balanzas, mensajeError) Then MasterLog.Notificar(mensajeError)
         BalanzasCantidad = Balanzas.Count
         CargarComboSucursales(Balanzas)
         BalanzaActualizarVista(flowPanelBalanzas, Balanzas, cmbBalanzasFiltroSucursales)
@@ -268,13 +268,13 @@ Public Class FrmMenuPrincipal
     ''' runs either way, and a failed save is shown.
     ''' </summary>
     Private Sub FrmMenuPrincipal_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim error1 As String = ""
+        Dim mensajeError As String = ""
         cancellationTokenSource.Cancel()
         If Estado = enumEstadoLectorVales.Activado Or Estado = enumEstadoLectorVales.Activando Then
             Estado = enumEstadoLectorVales.Desactivando
         End If
         If Estado = enumEstadoLectorVales.Desactivado Or Estado = enumEstadoLectorVales.Desactivando Then
-            If Not Persistencia.GuardarBalanzas(Balanzas, error1) Then MessageBox.Show(error1, "Error al guardar balanzas.", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If Not Persistencia.GuardarBalanzas(Balanzas, mensajeError) Then MessageBox.Show(mensajeError, "Error al guardar balanzas.", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
@@ -314,11 +314,11 @@ Public Class FrmMenuPrincipal
 
                 MasterLog.Notificar("Validación. Haciendo ping a la balanza.")
                 My.Application.DoEvents()
-                Dim error1 As String = ""
-                If ObriTor.Helpers.CheckIpConnection.Check(balanzaIngresada.Ip.ToString, error1) = False Then
+                Dim errorPing As String = ""
+                If ObriTor.Helpers.CheckIpConnection.Check(balanzaIngresada.Ip.ToString, errorPing) = False Then
                     balanzaIngresada.Ok = False
-                    balanzaIngresada.UltimoError = $"{Now()} Error de ping, revise la red. " & error1
-                    Dim errormsg As String = "Error de ping, revise la red. " & error1
+                    balanzaIngresada.UltimoError = $"{Now()} Error de ping, revise la red. " & errorPing
+                    Dim errormsg As String = "Error de ping, revise la red. " & errorPing
                     errormsg += "¿Desea abortar?"
                     Dim result As DialogResult = MessageBox.Show(errormsg, "Asistente", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                     If result = Windows.Forms.DialogResult.Yes Then
@@ -328,8 +328,8 @@ Public Class FrmMenuPrincipal
                 ' Saved right away. The panel is not refreshed here; the monitor timer refreshes
                 ' it once it sees Balanzas.Count change.
                 Balanzas.Add(balanzaIngresada)
-                Dim error2 As String = ""
-                If Not Persistencia.GuardarBalanzas(Balanzas, error2) Then MessageBox.Show(error2, "Error al guardar balanzas.", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Dim mensajeError As String = ""
+                If Not Persistencia.GuardarBalanzas(Balanzas, mensajeError) Then MessageBox.Show(mensajeError, "Error al guardar balanzas.", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al agregar balanza.", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -526,17 +526,17 @@ Public Class FrmMenuPrincipal
         Dim respuesta = InputBox("Introduzca nuevo ID. (Solo números)", "Asistente")
         Try
             If IsNothing(respuesta) OrElse IsNumeric(respuesta) = False Then Throw New Exception("El valor introducido no es válido. Solo se aceptan numeros positivos.")
-            Dim idByte As Integer = Nothing
-            If Integer.TryParse(respuesta, idByte) = False Then
+            Dim nuevoId As Integer = Nothing
+            If Integer.TryParse(respuesta, nuevoId) = False Then
                 Throw New Exception("El valor introducido no es válido. Solo se aceptan números positivos.")
             End If
             ' IDs are limited to the range 1 to 99.
-            If idByte < 1 OrElse idByte > 99 Then Throw New Exception("El valor introducido no es válido. Solo se aceptan números positivos [1-99].")
+            If nuevoId < 1 OrElse nuevoId > 99 Then Throw New Exception("El valor introducido no es válido. Solo se aceptan números positivos [1-99].")
 
 
             For Each balanza As ScaleControl In Balanzas
                 ' IdBalanza is compared with the text form of the number.
-                If balanza.IdBalanza.Equals(idByte.ToString()) Then
+                If balanza.IdBalanza.Equals(nuevoId.ToString()) Then
                     Dim errormsg As String = $"El nuevo ID ya existe."
                     errormsg += "¿Desea abortar?"
                     Dim result As DialogResult = MessageBox.Show(errormsg, "Asistente", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -547,7 +547,7 @@ Public Class FrmMenuPrincipal
                 End If
             Next
 
-            control.IdBalanza = idByte
+            control.IdBalanza = nuevoId
         Catch ex As Exception
             MessageBox.Show(ex.Message, "")
         End Try
@@ -580,8 +580,8 @@ Public Class FrmMenuPrincipal
                 ' Awaited so the progress task can show the bar before the form constructor blocks
                 ' the UI thread.
                 Await Task.Delay(2000)
-                Dim error1 As String = ""
-                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, error1)
+                Dim mensajeError As String = ""
+                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, mensajeError)
                 Dim formVendedores As New FrmVendedores(conexion, control.Ip, control.Modelo, control.UserFtp, control.PassFtp, New EvteTia.Seller, New BraleNo.Seller80, New BraleNo.Seller60)
                 If formVendedores.IsClosed = False Then
                     formVendedores.ShowDialog()
@@ -599,8 +599,8 @@ Public Class FrmMenuPrincipal
             Try
                 ActivateProgressBar(True)
                 Await Task.Delay(2000)
-                Dim error1 As String = ""
-                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, error1)
+                Dim mensajeError As String = ""
+                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, mensajeError)
                 Dim formDepartamentos As New FrmDepartamentos(conexion, control.Ip, New EvteTia.Department, New BraleNo.Department80, New BraleNo.Department60, control.Modelo, control.UserFtp, control.PassFtp)
                 ' Unlike the other portal handlers, this one hides the bar before the dialog
                 ' opens.
@@ -621,8 +621,8 @@ Public Class FrmMenuPrincipal
             Try
                 ActivateProgressBar(True)
                 Await Task.Delay(2000)
-                Dim error1 As String = ""
-                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, error1)
+                Dim mensajeError As String = ""
+                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, mensajeError)
                 Dim formGrupos As New FrmGrupos(conexion, control.Ip, control.Modelo, control.UserFtp, control.PassFtp, New EvteTia.Group, New BraleNo.Group80, New BraleNo.Group60)
                 If formGrupos.IsClosed = False Then
                     formGrupos.ShowDialog()
@@ -640,8 +640,8 @@ Public Class FrmMenuPrincipal
             Try
                 ActivateProgressBar(True)
                 Await Task.Delay(2000)
-                Dim error1 As String = ""
-                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, error1)
+                Dim mensajeError As String = ""
+                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, mensajeError)
                 Dim formPlus As New FrmPlus(conexion, control.Ip, control.Modelo, control.UserFtp, control.PassFtp, New EvteTia.Plu, New BraleNo.Plu80, New BraleNo.Plu60)
                 If formPlus.IsClosed = False Then
                     formPlus.ShowDialog()
@@ -659,8 +659,8 @@ Public Class FrmMenuPrincipal
             Try
                 ActivateProgressBar(True)
                 Await Task.Delay(2000)
-                Dim error1 As String = ""
-                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, error1)
+                Dim mensajeError As String = ""
+                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, mensajeError)
                 Dim formTeclas As New FrmTeclas(conexion, control.Ip, control.Modelo, control.UserFtp, control.PassFtp, New EvteTia.Key, New BraleNo.Key80, New BraleNo.Key60)
                 If formTeclas.IsClosed = False Then
                     formTeclas.ShowDialog()
@@ -678,8 +678,8 @@ Public Class FrmMenuPrincipal
             Try
                 ActivateProgressBar(True)
                 Await Task.Delay(2000)
-                Dim error1 As String = ""
-                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, error1)
+                Dim mensajeError As String = ""
+                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, mensajeError)
                 Dim formVales As New FrmVales(conexion, control, New EvteTia.Voucher, New BraleNo.Voucher80, New BraleNo.Voucher60)
                 If formVales.IsClosed = False Then
                     formVales.ShowDialog()
@@ -708,8 +708,8 @@ Public Class FrmMenuPrincipal
             Try
                 ActivateProgressBar(True)
                 Await Task.Delay(2000)
-                Dim error1 As String = ""
-                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, error1)
+                Dim mensajeError As String = ""
+                Dim conexion As New PeldarexUtiles.Conexion(My.Settings.CadenaConexion, mensajeError)
                 ' Receives the whole list, not only the filtered branch.
                 Dim formPlusMasivos As New FrmPlusMasivos(conexion, Balanzas, New EvteTia.Plu, New BraleNo.Plu80, New BraleNo.Plu60)
                 If formPlusMasivos.IsClosed = False Then
@@ -728,7 +728,7 @@ Public Class FrmMenuPrincipal
     ''' data.
     ''' </summary>
     Private Sub btnBalanzasExportar_Click(sender As Object, e As EventArgs) Handles btnBalanzasExportar.Click
-        Dim error1 As String = ""
+        Dim mensajeError As String = ""
         Dim filePath As String = ""
         Try
             Dim fbd As New FolderBrowserDialog
@@ -761,40 +761,40 @@ Public Class FrmMenuPrincipal
                         End Try
                         Return dataOut
                     End Function
-                Dim ScaleControlSerialize = New ScaleControlSerializer
+                Dim serializador = New ScaleControlSerializer
                 Dim separador = "|"
-                Dim input1 = RemoveUnnecessaryStuff(My.Settings.UniNegDescripcion)
-                Dim input2 = RemoveUnnecessaryStuff(My.Settings.localDescripcion)
-                Dim input4 = RemoveUnnecessaryStuff(My.Settings.bodegaDescripcion)
+                Dim uniNegDescripcion = RemoveUnnecessaryStuff(My.Settings.UniNegDescripcion)
+                Dim localDescripcion = RemoveUnnecessaryStuff(My.Settings.localDescripcion)
+                Dim bodegaDescripcion = RemoveUnnecessaryStuff(My.Settings.bodegaDescripcion)
                 ' Example: unineg 1, codloc 20 and codbod 3 give
                 ' "1-Retai_20-Centr_3-Bodeg_.peldarex". Split on '_', this yields exactly four
                 ' parts, which the importer requires before offering the static data. An '_' in a
                 ' description changes that count.
-                filePath = Path.Combine(fbd.SelectedPath, $"{My.Settings.unineg}-{input1}_{My.Settings.codloc}-{input2}_{My.Settings.codbod}-{input4}_.peldarex")
+                filePath = Path.Combine(fbd.SelectedPath, $"{My.Settings.unineg}-{uniNegDescripcion}_{My.Settings.codloc}-{localDescripcion}_{My.Settings.codbod}-{bodegaDescripcion}_.peldarex")
                 Dim output As String = ""
                 For Each scale As ScaleControl In Balanzas
                     ' Each scale is followed by '|', which leaves a trailing empty piece that the
                     ' importer skips. A serializer error aborts before anything is written.
-                    output += ScaleControlSerialize.Serialize(scale, error1) & separador
-                    If String.IsNullOrEmpty(error1) = False Then Throw New Exception(error1)
+                    output += serializador.Serialize(scale, mensajeError) & separador
+                    If String.IsNullOrEmpty(mensajeError) = False Then Throw New Exception(mensajeError)
                 Next
                 File.WriteAllText(filePath, output)
             Else
                 Throw New Exception("Error. No se seleccionò un destino valido.")
             End If
         Catch ex As Exception
-            error1 = $"Error. {ex.Message}"
+            mensajeError = $"Error. {ex.Message}"
         End Try
 
-        If String.IsNullOrEmpty(error1) Then
+        If String.IsNullOrEmpty(mensajeError) Then
             MessageBox.Show($"Listo, archivo creado con exitosamente. Destino: {filePath}")
         Else
-            MessageBox.Show(error1, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(mensajeError, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
     Private Sub btnBalanzasImportar_Click(sender As Object, e As EventArgs) Handles btnBalanzasImportar.Click
-        Dim error1 As String = ""
+        Dim mensajeError As String = ""
         Try
             Dim op As New OpenFileDialog()
             op.Filter = "Peldarex Scale (*.peldarex)|*.peldarex"
@@ -808,8 +808,8 @@ Public Class FrmMenuPrincipal
             ' without touching the static data.
             Dim values = Path.GetFileName(op.FileName).Split("_")
             If values.Length = 4 Then
-                Dim resultidk As DialogResult = MessageBox.Show("¿Desea importar datos estáticos tambien?", "", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-                If resultidk = Windows.Forms.DialogResult.Yes Then
+                Dim respuesta As DialogResult = MessageBox.Show("¿Desea importar datos estáticos tambien?", "", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+                If respuesta = Windows.Forms.DialogResult.Yes Then
                     Try
                         Dim inputUniNeg = values(0)
                         Dim inputCodloc = values(1)
@@ -843,10 +843,10 @@ Public Class FrmMenuPrincipal
             Dim balanzasLeidas As New List(Of ScaleControl)
             Dim arrayOfInput() As String = textInFile.Split("|")
             Dim serializador = New ScaleControlSerializer
-            For Each input1 As String In arrayOfInput
-                If String.IsNullOrEmpty(input1) Then Continue For
-                Dim balanzaIngresada As ScaleControl = serializador.Unserialize(input1, error1)
-                If String.IsNullOrEmpty(error1) = False Then Throw New Exception(error1)
+            For Each textoBalanza As String In arrayOfInput
+                If String.IsNullOrEmpty(textoBalanza) Then Continue For
+                Dim balanzaIngresada As ScaleControl = serializador.Unserialize(textoBalanza, mensajeError)
+                If String.IsNullOrEmpty(mensajeError) = False Then Throw New Exception(mensajeError)
                 ' Repeated IPs in the file are dropped, keeping the first.
                 If balanzasLeidas.Exists(Function(x) x.Ip.Equals(balanzaIngresada.Ip)) = False Then
                     balanzasLeidas.Add(balanzaIngresada)
@@ -858,15 +858,15 @@ Public Class FrmMenuPrincipal
             ' since the new list may hold other branches in the same number of scales.
             Balanzas = New List(Of ScaleControl)(balanzasLeidas)
         Catch ex As Exception
-            error1 = "Error. No se pudo leer balanzas. " & ex.Message
+            mensajeError = "Error. No se pudo leer balanzas. " & ex.Message
         End Try
 
-        If String.IsNullOrEmpty(error1) Then
+        If String.IsNullOrEmpty(mensajeError) Then
             CargarComboSucursales(Balanzas)
             BalanzaActualizarVista(flowPanelBalanzas, Balanzas, cmbBalanzasFiltroSucursales)
             BalanzaAsociarEventos(Balanzas)
         Else
-            MessageBox.Show(error1, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(mensajeError, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
@@ -926,9 +926,9 @@ Public Class FrmMenuPrincipal
                     ' branches follow the same steps, so a change to one usually belongs in the
                     ' other.
                     If balanza.Modelo = EnumScalesModel.DIGI_SM_120 Or balanza.Modelo = EnumScalesModel.DIGI_SM_60 Then
-                        Dim t2 = Await balanzaClaseLectora.LeerCsvAsync()
+                        Dim lectura = Await balanzaClaseLectora.LeerCsvAsync()
                         ' A missing result skips the scale without touching its Ok flag.
-                        If IsNothing(t2) OrElse IsNothing(t2.Item1) Then
+                        If IsNothing(lectura) OrElse IsNothing(lectura.Item1) Then
                             MasterLog.Notificar($"Balanza ({balanza.Ip}): Error interno de interoperador.")
                             Continue For
                         End If
@@ -936,7 +936,7 @@ Public Class FrmMenuPrincipal
                         ' This exact message prefix is how the reader reports a scale with no
                         ' vouchers. It is treated as success and sets Ok back to True, so
                         ' different wording from the reader would be handled as an error.
-                        If String.IsNullOrEmpty(t2.Item2) = False AndAlso t2.Item2.StartsWith("Datos de entrada indican que la balanza no tiene voucher") Then
+                        If String.IsNullOrEmpty(lectura.Item2) = False AndAlso lectura.Item2.StartsWith("Datos de entrada indican que la balanza no tiene voucher") Then
                             balanza.Ok = True
                             MasterLog.Notificar($"Balanza ({balanza.Ip}): No tiene vales pendientes.")
                             Continue For
@@ -944,16 +944,16 @@ Public Class FrmMenuPrincipal
 
                         ' Any other message marks the scale as failed, but the vouchers returned
                         ' with it are still processed below.
-                        If String.IsNullOrEmpty(t2.Item2) = False Then
+                        If String.IsNullOrEmpty(lectura.Item2) = False Then
                             MasterLog.Notificar($"Error lectura vales balanza ({balanza.Ip}).")
-                            MasterLog.Notificar($"{t2.Item2}.")
+                            MasterLog.Notificar($"{lectura.Item2}.")
                             balanza.Ok = False
-                            balanza.UltimoError = $"{Now()} Error al leer vales balanza. {t2.Item2}."
+                            balanza.UltimoError = $"{Now()} Error al leer vales balanza. {lectura.Item2}."
                         End If
 
                         If Estado <> enumEstadoLectorVales.Activado Then Exit For
 
-                        For Each vale In t2.Item1
+                        For Each vale In lectura.Item1
                             If Estado <> enumEstadoLectorVales.Activado Then Exit For
                             Try
                                 '' EN PRUEBAS
@@ -988,28 +988,28 @@ Public Class FrmMenuPrincipal
 
                         Next
                     Else
-                        Dim t2 = Await balanzaClaseLectora.LeerAsync()
-                        If IsNothing(t2) OrElse IsNothing(t2.Item1) Then
+                        Dim lectura = Await balanzaClaseLectora.LeerAsync()
+                        If IsNothing(lectura) OrElse IsNothing(lectura.Item1) Then
                             MasterLog.Notificar($"Balanza ({balanza.Ip}): Error interno de interoperador.")
                             Continue For
                         End If
 
-                        If String.IsNullOrEmpty(t2.Item2) = False AndAlso t2.Item2.StartsWith("Datos de entrada indican que la balanza no tiene voucher") Then
+                        If String.IsNullOrEmpty(lectura.Item2) = False AndAlso lectura.Item2.StartsWith("Datos de entrada indican que la balanza no tiene voucher") Then
                             balanza.Ok = True
                             MasterLog.Notificar($"Balanza ({balanza.Ip}): No tiene vales pendientes.")
                             Continue For
                         End If
 
-                        If String.IsNullOrEmpty(t2.Item2) = False Then
+                        If String.IsNullOrEmpty(lectura.Item2) = False Then
                             MasterLog.Notificar($"Error lectura vales balanza ({balanza.Ip}).")
-                            MasterLog.Notificar($"{t2.Item2}.")
+                            MasterLog.Notificar($"{lectura.Item2}.")
                             balanza.Ok = False
-                            balanza.UltimoError = $"{Now()} Error al leer vales balanza. {t2.Item2}."
+                            balanza.UltimoError = $"{Now()} Error al leer vales balanza. {lectura.Item2}."
                         End If
 
                         If Estado <> enumEstadoLectorVales.Activado Then Exit For
 
-                        For Each vale In t2.Item1
+                        For Each vale In lectura.Item1
                             If Estado <> enumEstadoLectorVales.Activado Then Exit For
                             Try
                                 '' EN PRUEBAS
@@ -1116,7 +1116,7 @@ Public Class FrmMenuPrincipal
 #Region "Balanzas import export ms sql."
 
     Private Sub btnGuardarBalanzasMsSql_Click(sender As Object, e As EventArgs) Handles btnGuardarBalanzasMsSql.Click
-        Dim error1 As String = ""
+        Dim mensajeError As String = ""
         Dim mensaje = "Esta acción sobreescribirá las balanzas en base de datos. Si esta seguro de realizar esta acción, introduzca clave de administrador:"
         Dim result As Boolean = InputBox(mensaje, "Asistente").Equals("2410")
         If result Then
@@ -1127,15 +1127,15 @@ Public Class FrmMenuPrincipal
                 Dim persistenciaSql As New PersistenciaMsSql(scaleSerializer, conn)
                 ' Overwrites the database copy for the current login with the in-memory list. Any
                 ' exception text is appended to the error this call reports.
-                persistenciaSql.GuardarBalanzas(My.Settings.login, Balanzas, error1)
+                persistenciaSql.GuardarBalanzas(My.Settings.login, Balanzas, mensajeError)
             Catch ex As Exception
-                error1 += ex.Message
+                mensajeError += ex.Message
             End Try
 
-            If error1 = "" Then
+            If mensajeError = "" Then
                 MessageBox.Show("Guardado exitoso.", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
-                MessageBox.Show("Error al guardar. " & error1, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Error al guardar. " & mensajeError, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Else
             MessageBox.Show("Operación cancelada.", "", MessageBoxButtons.OK, MessageBoxIcon.Error)

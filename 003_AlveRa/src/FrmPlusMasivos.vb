@@ -186,8 +186,8 @@ Partial Public Class FrmPlusMasivos
         ActivateProgressBar(True)
         Dim informe = Await CargarPlusBalanzasAsync()
         ActivateProgressBar(False)
-        Dim frmVisorTxxt As New FrmVisorTexto("PLUS", "CARGA MASIVA", informe)
-        frmVisorTxxt.Show()
+        Dim visor As New FrmVisorTexto("PLUS", "CARGA MASIVA", informe)
+        visor.Show()
     End Sub
 
     Private Async Sub btnBalanzaLimpiar_Click(sender As Object, e As EventArgs) Handles btnBalanzaLimpiar.Click
@@ -195,8 +195,8 @@ Partial Public Class FrmPlusMasivos
         ActivateProgressBar(True)
         Dim informe = Await LimpiarPlusBalanzasAsync()
         ActivateProgressBar(False)
-        Dim frmVisorTxxt As New FrmVisorTexto("PLUS", "LIMPIEZA MASIVA", informe)
-        frmVisorTxxt.Show()
+        Dim visor As New FrmVisorTexto("PLUS", "LIMPIEZA MASIVA", informe)
+        visor.Show()
     End Sub
 
     Private Sub ToolStripMenuItemDgvBalanzasMarcarTodo_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemDgvBalanzasMarcarTodo.Click

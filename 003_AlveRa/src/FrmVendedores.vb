@@ -271,8 +271,8 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         If EsCsv(modelScale) Then
             Dim result = Await LeerVendedoresBalanzaCsvAsync(ip, userFTP, passFTP, scaleSellerCsv)
             If String.IsNullOrEmpty(result.Item2) Then
-                Dim frmVisorTxxt As New FrmVisorTexto("VENDEDORES", $"BALANZA '{ip.ToString}'", result.Item1)
-                frmVisorTxxt.Show()
+                Dim visor As New FrmVisorTexto("VENDEDORES", $"BALANZA '{ip.ToString}'", result.Item1)
+                visor.Show()
             Else
                 MessageBox.Show(result.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
@@ -280,8 +280,8 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
 
             Dim Result = Await LeerVendedoresBalanzaAsStringAsync(ip, scaleSeller)
             If String.IsNullOrEmpty(Result.Item2) Then
-                Dim frmVisorTxxt As New FrmVisorTexto("VENDEDORES", $"BALANZA '{ip.ToString}'", Result.Item1)
-                frmVisorTxxt.Show()
+                Dim visor As New FrmVisorTexto("VENDEDORES", $"BALANZA '{ip.ToString}'", Result.Item1)
+                visor.Show()
             Else
                 MessageBox.Show(Result.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
@@ -462,16 +462,16 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         Dim vendedores As (List(Of Object), String) = (New List(Of Object), "")
 
         'OBTENGO LOS DATOS CRUDOS DE LA BALANZA
-        Dim pathRestult = Await scaleSellerCsv.GetCsvAsync(ip, userFtp, passFtp, 15000)
+        Dim pathResult = Await scaleSellerCsv.GetCsvAsync(ip, userFtp, passFtp, 15000)
 
         'SI EXISTE ERROR, RETORNO EL ERROE OCURRIDO
-        If Not String.IsNullOrEmpty(pathRestult.Item2) Then
-            vendedores.Item2 = pathRestult.Item2
+        If Not String.IsNullOrEmpty(pathResult.Item2) Then
+            vendedores.Item2 = pathResult.Item2
             Return vendedores
         End If
 
         'SI NO EXISTE ERROR, CONVIERTO EL ARCHIVO CSV A UNA LISTA DE OBJETOS
-        Dim resultConvertCsvToObject = Await scaleSellerCsv.ConvertCsvToObjectAsync(pathRestult.Item1.PathData)
+        Dim resultConvertCsvToObject = Await scaleSellerCsv.ConvertCsvToObjectAsync(pathResult.Item1.PathData)
 
         'SI EXISTE ERROR AL CONVERTIR EL ARCHIVO CSV A OBJETO, RETORNO EL ERROR
         If Not String.IsNullOrEmpty(resultConvertCsvToObject.Item2) Then
@@ -480,7 +480,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         End If
 
         'SI NO HAY ERROR ELIMINO EL ARCHIVO CSV
-        IO.File.Delete(pathRestult.Item1.PathData)
+        IO.File.Delete(pathResult.Item1.PathData)
         'SI NO HAY ERROR CORVIERTO LOS DATOS DEL ARCHIVO CSV RAW PARA SER USADO POR BALANZA
 
         Dim presentados = Await scaleSellerCsv.ConvertAsync(resultConvertCsvToObject.Item1)
@@ -490,12 +490,12 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
     End Function
     Public Shared Async Function LeerVendedoresBalanzaAsStringAsync(ip As System.Net.IPAddress, scaleSeller As Seller) As Task(Of (String, String))
         Dim result As (String, String) = ("", "")
-        Dim resl = Await LeerVendedoresBalanzaAsSellerPeldarexFormatDataObjectAsync(ip, scaleSeller)
-        If Not String.IsNullOrEmpty(resl.Item2) Then
-            result.Item2 = resl.Item2
+        Dim leidos = Await LeerVendedoresBalanzaAsSellerPeldarexFormatDataObjectAsync(ip, scaleSeller)
+        If Not String.IsNullOrEmpty(leidos.Item2) Then
+            result.Item2 = leidos.Item2
         Else
-            result.Item1 &= $"{vbNewLine}Resumen:{vbNewLine}Cantidad de registros: {resl.Item1.Count}{vbNewLine}{vbNewLine}Detalles:{vbNewLine}     Codigo   Nombre{vbNewLine}"
-            For Each itm In resl.Item1
+            result.Item1 &= $"{vbNewLine}Resumen:{vbNewLine}Cantidad de registros: {leidos.Item1.Count}{vbNewLine}{vbNewLine}Detalles:{vbNewLine}     Codigo   Nombre{vbNewLine}"
+            For Each itm In leidos.Item1
                 ' "0#" keeps at least two digits and PadLeft right-aligns to six, so code 7
                 ' becomes "    07".
                 result.Item1 &= $"{vbNewLine}     {itm.SellerCode.ToString("0#").PadLeft(6, " "c)}   {itm.SellerName}"
@@ -507,20 +507,20 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
 
     Public Shared Async Function LeerVendedoresBalanzaCsvAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleSeller As Object) As Task(Of (String, String))
         Dim result As (String, String) = ("", "")
-        Dim resl = Await LeerVendedoresBalanzaCsvSellerPeldarexFormatDataObjectAsync(ip, userFtp, passFtp, scaleSeller)
-        If Not String.IsNullOrEmpty(resl.Item2) Then
-            result.Item2 = resl.Item2
+        Dim leidos = Await LeerVendedoresBalanzaCsvSellerPeldarexFormatDataObjectAsync(ip, userFtp, passFtp, scaleSeller)
+        If Not String.IsNullOrEmpty(leidos.Item2) Then
+            result.Item2 = leidos.Item2
         Else
             ' The literal keeps its source indentation, so these report lines start with spaces,
             ' unlike the vbNewLine version in LeerVendedoresBalanzaAsStringAsync.
             result.Item1 &= $"
                 Resumen:
-                Cantidad de registros: {resl.Item1.Count}
+                Cantidad de registros: {leidos.Item1.Count}
 
                 Detalles:
                      Codigo   Nombre
                 "
-            For Each itm In resl.Item1
+            For Each itm In leidos.Item1
                 result.Item1 &= $"{vbNewLine}     {CInt(itm.SellerCode).ToString("0#").PadLeft(6, " "c)}   {itm.SellerName}"
             Next
         End If
@@ -537,7 +537,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         dt.Columns.Add("clave")
         dt.Columns.Add("descripcion")
 
-        Dim resulOperation As (DataTable, String) = (dt, "")
+        Dim resultOperation As (DataTable, String) = (dt, "")
         Dim result As (List(Of SellerPeldarexFormatDataObject), String) = (New List(Of SellerPeldarexFormatDataObject), "")
         Try
 
@@ -550,12 +550,12 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
             If Not String.IsNullOrEmpty(result.Item2) Then Throw New Exception(result.Item2)
 
             For Each itm In result.Item1
-                resulOperation.Item1.Rows.Add(itm.SellerCode, itm.SellerName)
+                resultOperation.Item1.Rows.Add(itm.SellerCode, itm.SellerName)
             Next
         Catch ex As Exception
-            resulOperation.Item2 &= ex.Message
+            resultOperation.Item2 &= ex.Message
         End Try
-        Return resulOperation
+        Return resultOperation
     End Function
     Public Shared Async Function LeerDatosBalanzaCsvDataTableAsync(ip As System.Net.IPAddress, userFtp As String, passFtp As String, scaleSellerCsv As Object) As Task(Of (DataTable, String))
 
@@ -563,7 +563,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         dt.Columns.Add("clave")
         dt.Columns.Add("descripcion")
 
-        Dim resulOperation As (DataTable, String) = (dt, "")
+        Dim resultOperation As (DataTable, String) = (dt, "")
         Dim result As (List(Of Object), String) = (New List(Of Object), "")
         Try
 
@@ -576,12 +576,12 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
             If Not String.IsNullOrEmpty(result.Item2) Then Throw New Exception(result.Item2)
 
             For Each itm In result.Item1
-                resulOperation.Item1.Rows.Add(itm.SellerCode, itm.SellerName)
+                resultOperation.Item1.Rows.Add(itm.SellerCode, itm.SellerName)
             Next
         Catch ex As Exception
-            resulOperation.Item2 &= ex.Message
+            resultOperation.Item2 &= ex.Message
         End Try
-        Return resulOperation
+        Return resultOperation
     End Function
     ''' <summary>
     ''' The (Boolean, String) tuple is returned boxed as Object; btnLimpiar_Click reads Item1 and
@@ -599,16 +599,16 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         Dim Resultado As (Boolean, String) = (False, "")
 
         'OBTENGO LOS DATOS CRUDOS DE LA BALANZA
-        Dim pathRestult = Await scaleSellerCsv.GetCsvAsync(ip, userFtp, passFtp, 15000)
+        Dim pathResult = Await scaleSellerCsv.GetCsvAsync(ip, userFtp, passFtp, 15000)
 
         'SI EXISTE ERROR, RETORNO EL ERROE OCURRIDO
-        If Not String.IsNullOrEmpty(pathRestult.Item2) Then
-            Resultado.Item2 = pathRestult.Item2
+        If Not String.IsNullOrEmpty(pathResult.Item2) Then
+            Resultado.Item2 = pathResult.Item2
             Return Resultado
         End If
 
         'SI NO EXISTE ERROR, CONVIERTO EL ARCHIVO CSV A UNA LISTA DE OBJETOS
-        Dim resultConvertCsvToObject = Await scaleSellerCsv.ConvertCsvToObjectAsync(pathRestult.Item1.PathData)
+        Dim resultConvertCsvToObject = Await scaleSellerCsv.ConvertCsvToObjectAsync(pathResult.Item1.PathData)
 
         'SI EXISTE ERROR AL CONVERTIR EL ARCHIVO CSV A OBJETO, RETORNO EL ERROR
         If Not String.IsNullOrEmpty(resultConvertCsvToObject.Item2) Then
@@ -617,7 +617,7 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         End If
 
         'SI NO HAY ERROR ELIMINO EL ARCHIVO CSV
-        IO.File.Delete(pathRestult.Item1.PathData)
+        IO.File.Delete(pathResult.Item1.PathData)
 
         Resultado = Await scaleSellerCsv.ClearBufferCsvAsync(ip, resultConvertCsvToObject.Item1, userFtp, passFtp, 10000)
 

@@ -71,10 +71,10 @@ Public Module PantallasBalanza
     ''' Downloads a CSV table of the scale and parses it; the local file is deleted after a good parse.
     ''' </summary>
     Private Async Function LeerTablaCsvCrudaAsync(Of TRaw As IScaleRawData, TOut As IPresenterData)(tabla As CsvScaleTable(Of TRaw, TOut), ip As IPAddress, userFtp As String, passFtp As String) As Task(Of (List(Of TRaw), String))
-        Dim pathRestult = Await tabla.GetCsvAsync(ip, userFtp, passFtp, 15000)
-        If Not String.IsNullOrEmpty(pathRestult.Item2) Then Return (New List(Of TRaw), pathRestult.Item2)
-        Dim resultConvertCsvToObject = Await tabla.ConvertCsvToObjectAsync(pathRestult.Item1.PathData)
-        If String.IsNullOrEmpty(resultConvertCsvToObject.Item2) Then IO.File.Delete(pathRestult.Item1.PathData)
+        Dim pathResult = Await tabla.GetCsvAsync(ip, userFtp, passFtp, 15000)
+        If Not String.IsNullOrEmpty(pathResult.Item2) Then Return (New List(Of TRaw), pathResult.Item2)
+        Dim resultConvertCsvToObject = Await tabla.ConvertCsvToObjectAsync(pathResult.Item1.PathData)
+        If String.IsNullOrEmpty(resultConvertCsvToObject.Item2) Then IO.File.Delete(pathResult.Item1.PathData)
         Return resultConvertCsvToObject
     End Function
 
@@ -108,8 +108,8 @@ Public Module PantallasBalanza
 
     Public Sub MostrarReporte(titulo As String, ip As IPAddress, resultado As (String, String))
         If String.IsNullOrEmpty(resultado.Item2) Then
-            Dim frmVisorTxxt As New FrmVisorTexto(titulo, $"BALANZA '{ip}'", resultado.Item1)
-            frmVisorTxxt.Show()
+            Dim visor As New FrmVisorTexto(titulo, $"BALANZA '{ip}'", resultado.Item1)
+            visor.Show()
         Else
             MessageBox.Show(resultado.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If

@@ -557,8 +557,8 @@ Public Class FrmMenuPrincipal
     ''' The default button is No. Deletion goes by IP, and the panel updates on the next timer tick.
     ''' </summary>
     Private Sub Eliminar_Click(control As ScaleControl)
-        Dim respuesta As String = $"Estas seguro que deseas eliminar la balanza con el identificador ({control.IdBalanza})."
-        Dim dialog As DialogResult = MessageBox.Show(respuesta, "Asistente", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
+        Dim pregunta As String = $"Estas seguro que deseas eliminar la balanza con el identificador ({control.IdBalanza})."
+        Dim dialog As DialogResult = MessageBox.Show(pregunta, "Asistente", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
         If dialog = Windows.Forms.DialogResult.Yes Then
             BalanzaEliminar(control.Ip)
         End If

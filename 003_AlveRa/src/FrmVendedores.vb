@@ -294,11 +294,11 @@ AND (   codVen LIKE '%{txtFiltro.Text.Trim().Replace("'", "''")}%'
         ActivateProgressBar(True)
 
         If EsCsv(modelScale) Then
-            Dim err = Await LimpiarDatosCsvBalanzaAsync(ip, userFTP, passFTP, scaleSellerCsv)
-            If err.Item1 Then
+            Dim resultado = Await LimpiarDatosCsvBalanzaAsync(ip, userFTP, passFTP, scaleSellerCsv)
+            If resultado.Item1 Then
                 MessageBox.Show("Eliminado exitoso", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
-                MessageBox.Show(err.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(resultado.Item2, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         Else
             Dim Resultado = Await LimpiarDatosBalanzaAsync(ip, scaleSeller)

@@ -29,8 +29,8 @@ Public Module Utiles
 
     Public Function ChecksumEAN13(barcode As String) As (id As Integer, [error] As String)
         Dim retorno As (id As Integer, [error] As String) = (0, "")
-        Dim peso3 As Integer = 0
-        Dim peso1 As Integer = 0
+        Dim sumaPeso1 As Integer = 0
+        Dim sumaPeso3 As Integer = 0
         Dim n As Integer = 11
         Try
             Dim sum As Integer
@@ -38,13 +38,13 @@ Public Module Utiles
             ' Example: "000000000001" gives sum 3, check digit 7.
             For i = 1 To 12
                 If i Mod 2 Then
-                    peso1 = peso1 + Val(barcode(n))
+                    sumaPeso3 = sumaPeso3 + Val(barcode(n))
                 Else
-                    peso3 = peso3 + Val(barcode(n))
+                    sumaPeso1 = sumaPeso1 + Val(barcode(n))
                 End If
                 n = n - 1
             Next
-            sum = peso3 + 3 * peso1
+            sum = sumaPeso1 + 3 * sumaPeso3
             ' The outer Mod 10 maps a sum that is a multiple of 10 to 0 rather than 10.
             retorno.id = (10 - (sum Mod 10)) Mod 10
 

@@ -55,14 +55,14 @@ Public Class ValesBalanzaLector
         Dim retdata = (New List(Of BraleNo.VoucherPeldarexFormatDataObject), "")
 
 
-        Dim voucherHexData = Await scaleVoucherCsv.GetCsvDataAsync(ip, userFTP, passFTP, 10000)
+        Dim voucherCsvData = Await scaleVoucherCsv.GetCsvDataAsync(ip, userFTP, passFTP, 10000)
         ' This fetch reports its error in the third item; the first two carry the file paths
         ' parsed below.
-        If Not String.IsNullOrEmpty(voucherHexData.Item3) Then
-            retdata.Item2 = voucherHexData.Item3 : Return retdata
+        If Not String.IsNullOrEmpty(voucherCsvData.Item3) Then
+            retdata.Item2 = voucherCsvData.Item3 : Return retdata
         End If
 
-        Dim voucherObjectList = Await scaleVoucherCsv.ConvertCsvDataToObjectAsync(voucherHexData.Item1.PathData, voucherHexData.Item2.PathData, Nothing)
+        Dim voucherObjectList = Await scaleVoucherCsv.ConvertCsvDataToObjectAsync(voucherCsvData.Item1.PathData, voucherCsvData.Item2.PathData, Nothing)
         If Not String.IsNullOrEmpty(voucherObjectList.Item2) Then
             retdata.Item2 = voucherObjectList.Item2 : Return retdata
         End If

@@ -23,12 +23,12 @@ Public Class ValesCsvBalanzaEliminador
         Dim retData = (False, "")
 
         Try
-            Dim voucherHexData = Await voucherCsv.GetCsvDataAsync(ip, userFTP, passFTP, 10000)
-            If Not String.IsNullOrEmpty(voucherHexData.Item3) Then
-                retData.Item2 = voucherHexData.Item3 : Exit Try
+            Dim voucherCsvData = Await voucherCsv.GetCsvDataAsync(ip, userFTP, passFTP, 10000)
+            If Not String.IsNullOrEmpty(voucherCsvData.Item3) Then
+                retData.Item2 = voucherCsvData.Item3 : Exit Try
             End If
 
-            Dim voucherObjectList = Await voucherCsv.ConvertCsvDataToObjectAsync(voucherHexData.Item1.PathData, voucherHexData.Item2.PathData, Nothing)
+            Dim voucherObjectList = Await voucherCsv.ConvertCsvDataToObjectAsync(voucherCsvData.Item1.PathData, voucherCsvData.Item2.PathData, Nothing)
             If Not String.IsNullOrEmpty(voucherObjectList.Item2) Then
                 retData.Item2 = voucherObjectList.Item2 : Exit Try
             End If

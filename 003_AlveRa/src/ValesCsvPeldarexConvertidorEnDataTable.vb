@@ -46,17 +46,17 @@ Public Class ValesCsvPeldarexConvertidorEnDataTable
                            ' ObtenerDetallesAsync. With no such lines the total is 0, printed as
                            ' "000000".
                            Dim montoTotal As Decimal = voucher.Details.Where(Function(x) x.Eliminado = False).Sum(Function(x) x.PrecioVenta)
-                           Dim vale As Integer = voucher.Header.NroVale
+                           Dim nroVale As Integer = voucher.Header.NroVale
                            ' The body is the scale id, then the voucher number padded to 4 and the
                            ' total padded to 6. For example, scale 12, vale 37 and total 1500 give
                            ' "120037001500". PadLeft never truncates, so it is twelve digits only
                            ' if the scale id has two digits, the number has at most four and the
                            ' total prints in at most six characters. Decimal ToString follows the
                            ' current culture and keeps the value's scale.
-                           Dim codigoBarraFormatoEAN13 As String = Me.idBalanza & vale.ToString.PadLeft(4, "0"c) & montoTotal.ToString.PadLeft(6, "0"c)
+                           Dim codigoBarraFormatoEAN13 As String = Me.idBalanza & nroVale.ToString.PadLeft(4, "0"c) & montoTotal.ToString.PadLeft(6, "0"c)
                            ' Appends the first item of the checksum result to the body.
                            codigoBarraFormatoEAN13 &= Utiles.ChecksumEAN13(codigoBarraFormatoEAN13).Item1
-                           rpta.Rows.Add(vale, voucher.Header.Fecha, montoTotal, Me.codloc, Me.idBalanza, codigoBarraFormatoEAN13, Me.loging)
+                           rpta.Rows.Add(nroVale, voucher.Header.Fecha, montoTotal, Me.codloc, Me.idBalanza, codigoBarraFormatoEAN13, Me.loging)
                        End Sub)
 
         Return rpta

@@ -273,9 +273,7 @@ Public Class FrmMenuPrincipal
         If Estado = enumEstadoLectorVales.Activado Or Estado = enumEstadoLectorVales.Activando Then
             Estado = enumEstadoLectorVales.Desactivando
         End If
-        If Estado = enumEstadoLectorVales.Desactivado Or Estado = enumEstadoLectorVales.Desactivando Then
-            If Not Persistencia.GuardarBalanzas(Balanzas, mensajeError) Then MessageBox.Show(mensajeError, "Error al guardar balanzas.", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End If
+        If Not Persistencia.GuardarBalanzas(Balanzas, mensajeError) Then MessageBox.Show(mensajeError, "Error al guardar balanzas.", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
     ''' <summary>

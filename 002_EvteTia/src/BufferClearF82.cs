@@ -49,7 +49,7 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de limpieza del buffer digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // The result file is the only sign that the scale answered; success is set only
                 // after it appears.
-                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+                if (!DigicomCommands.IsCompletedResult(resultFilePath))
                     throw new Exception("No hubo respuesta de la balanza al intentar borrar archivo F82. Revisar conexión e intentar de nuevo.");
 
                 result.isSuccess = true;

@@ -45,7 +45,7 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de limpieza del buffer digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // A process that finishes but leaves no result file is treated as no response from
                 // the scale.
-                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+                if (!DigicomCommands.IsCompletedResult(resultFilePath))
                     throw new Exception("No hubo respuesta de la balanza al intentar borrar archivo F92. Revisar conexión e intentar de nuevo.");
 
                 result.isSuccess = true;

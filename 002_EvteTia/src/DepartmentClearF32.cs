@@ -44,7 +44,7 @@ namespace EvteTia
                 if (!mainProcessResult.isSuccess)
                     throw new Exception($"Error. El proceso de eliminado de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // Without a result file the clear counts as failed, even if the process finished.
-                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+                if (!DigicomCommands.IsCompletedResult(resultFilePath))
                     throw new Exception("Error. El proceso de eliminado de departamentos no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
                 result.isSuccess = true;

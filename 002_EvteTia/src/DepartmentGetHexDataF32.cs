@@ -44,7 +44,7 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de lectura de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // The result file and the F32 file are both required. A reply from the scale with
                 // no data file is still an error.
-                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+                if (!DigicomCommands.IsCompletedResult(resultFilePath))
                     throw new Exception("Error. El proceso de lectura de departamentos no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
                 if (!File.Exists(F32FilePath))
                     throw new Exception("Digicom no creó el archivo F32 correspondiente a la lectura de departamentos.");

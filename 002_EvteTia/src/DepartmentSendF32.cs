@@ -49,7 +49,7 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de envio de departamentos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // The data file is left in place after the send; only the result file proves the
                 // scale answered.
-                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+                if (!DigicomCommands.IsCompletedResult(resultFilePath))
                     throw new Exception("Error en el proceso de envio de departamentos. Revisar conexión e intentar de nuevo.");
 
                 result.isSuccess = true;

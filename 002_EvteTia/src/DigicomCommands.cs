@@ -1,10 +1,11 @@
+using System.IO;
 using System.Net;
 
 namespace EvteTia
 {
 	/// <summary>
 	/// Builds the CMD.EXE argument strings for the transfer tool: "/C" runs one command and exits,
-	/// followed by the operation, file number and scale IP.
+	/// followed by the operation, file number and scale IP; and reads the result file the tool writes.
 	/// </summary>
 	internal static class DigicomCommands
 	{
@@ -78,6 +79,13 @@ namespace EvteTia
 		internal static string KeySendF65Command(IPAddress ip) => $@"/C Famadigi.fm WR 65 {ip}";
 
 		#endregion
+
+		/// <summary>
+		/// The tool writes "FILE:0" to the result file when an operation is complete; ":1" is an
+		/// incomplete operation, and no file means the scale did not answer.
+		/// </summary>
+		internal static bool IsCompletedResult(string resultFilePath)
+			=> File.Exists(resultFilePath) && File.ReadAllText(resultFilePath).Trim().EndsWith(":0");
 
 	}
 }

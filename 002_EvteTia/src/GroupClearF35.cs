@@ -42,7 +42,7 @@ namespace EvteTia
                 if (!mainProcessResult.isSuccess)
                     throw new Exception($"Error. El proceso de eliminado de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // A missing result file means the scale did not answer, and the call fails.
-                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+                if (!DigicomCommands.IsCompletedResult(resultFilePath))
                     throw new Exception("Error. El proceso de eliminado de grupos no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
                 result.isSuccess = true;

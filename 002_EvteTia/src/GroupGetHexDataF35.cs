@@ -44,7 +44,7 @@ namespace EvteTia
                     throw new Exception($"Error. El proceso de lectura de grupos digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
                 // Both the result file and the data file must exist; a reply without data is an
                 // error.
-                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+                if (!DigicomCommands.IsCompletedResult(resultFilePath))
                     throw new Exception("Error. El proceso de lectura de grupos no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
                 // The data file is deleted only after it is read successfully.
                 if (!File.Exists(F35FilePath))

@@ -56,7 +56,7 @@ namespace EvteTia
 
 
                 // Check result
-                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
+                if (!DigicomCommands.IsCompletedResult(resultFilePath))   // NOTE: result:0 exists but sometimes result:1 also exists and means 'incomplete command operation'
                     throw new Exception($"Error. El proceso de eliminado de teclas no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
 

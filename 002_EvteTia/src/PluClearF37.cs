@@ -47,7 +47,7 @@ namespace EvteTia
 
                 // The process can finish without the scale answering; a missing "result" file is
                 // the only sign of that.
-                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0")) throw new Exception("Error. El proceso de eliminado de PLUs no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
+                if (!DigicomCommands.IsCompletedResult(resultFilePath)) throw new Exception("Error. El proceso de eliminado de PLUs no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
                 result.ExecutionOk = true;
             }

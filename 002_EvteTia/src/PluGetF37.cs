@@ -47,7 +47,7 @@ namespace EvteTia
 
                 #endregion
 
-                if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0")) throw new Exception("Error. El proceso de lectura de PLUs no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
+                if (!DigicomCommands.IsCompletedResult(resultFilePath)) throw new Exception("Error. El proceso de lectura de PLUs no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
                 // A "result" file without the dump still counts as failure; both must exist.
                 if (!File.Exists(F37FilePath)) throw new Exception("Digicom no creó el archivo F37 correspondiente a la lectura de PLUs.");
 

@@ -69,7 +69,7 @@ namespace EvteTia
 
 				// The tool creates "result" only when the scale answered, so a missing file means
 				// failure even if the process ended in time.
-				if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+				if (!DigicomCommands.IsCompletedResult(resultFilePath))
 					throw new Exception("Error en el proceso de envio de PLUs. Revisar conexión e intentar de nuevo.");
 
 				result.success = true;

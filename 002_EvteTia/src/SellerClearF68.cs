@@ -50,7 +50,7 @@ namespace EvteTia
 
 				// A missing result file means the scale did not respond, even though the process
 				// finished in time.
-				if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+				if (!DigicomCommands.IsCompletedResult(resultFilePath))
 					throw new Exception("Error. El proceso de eliminado de vendedores no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
 				result.success = true;

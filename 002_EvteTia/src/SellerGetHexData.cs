@@ -56,7 +56,7 @@ namespace EvteTia
 				if (!mainProcessResult.isSuccess)
 					throw new Exception($@"Error. El proceso de lectura de vendedores digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
-				if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+				if (!DigicomCommands.IsCompletedResult(resultFilePath))
 					throw new Exception("Error. El proceso de lectura de vendedores no se realizó con exito. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
 				// A result file can exist while the data file does not, so each is checked on its

@@ -60,7 +60,7 @@ namespace EvteTia
 				if (!mainProcessResult.isSuccess)
 					throw new Exception($@"Error. El proceso de envio de vendedores digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
-				if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+				if (!DigicomCommands.IsCompletedResult(resultFilePath))
 					throw new Exception("Error en el proceso de envio de vendedores. Revisar conexión e intentar de nuevo.");
 
 				result.success = true;

@@ -46,7 +46,7 @@ namespace EvteTia
 				if (!mainProcessResult.isSuccess)
 					throw new Exception($@"Error. El proceso de limpieza del buffer digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
-				if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+				if (!DigicomCommands.IsCompletedResult(resultFilePath))
 					throw new Exception("No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
 				result.success = true;

@@ -55,7 +55,7 @@ namespace EvteTia
 				if (!mainProcessResult.isSuccess)
 					throw new Exception($@"Error. El proceso de lectura de vales digicom fue cancelado por tardar más de {timeout / 1000} segundos." + mainProcessResult.errorMsg);
 
-				if (!File.Exists(resultFilePath) || !File.ReadAllText(resultFilePath).Trim().EndsWith(":0"))
+				if (!DigicomCommands.IsCompletedResult(resultFilePath))
 					throw new Exception("Error. No se pudo lograr lectura de vales. No hubo respuesta de la balanza. Revisar conexión e intentar de nuevo.");
 
 				// The result file only shows the scale answered; the F81 file must also exist
